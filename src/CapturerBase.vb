@@ -40,6 +40,13 @@ Public Class CapturerBase
         Public redirectRequest As VideoRequest
         Public contentType As String
         Public fileName As String
+        ''' <summary>
+        ''' The request's URL and the URL of the redirect that led to it, which may be Nothing.
+        ''' </summary>
+        Sub New(ByVal url As Uri, ByVal redirectUrl As Uri)
+            Me.directRequest = New VideoRequest(url)
+            Me.redirectRequest = New VideoRequest(redirectUrl)
+        End Sub
     End Structure
     Public Enum CaptureState
         StateOn

@@ -61,7 +61,7 @@ Public Class Converter
                     ' Brings back this form and closes the progress form that ButtonX2_Click
                     ' showed.
                     Me.Show()
-                    Converting.Close()
+                    LoadingFiles.Close()
 
                     ' The lower-case "converting" still finds the file, because Windows file names
                     ' are not case sensitive.
@@ -114,7 +114,7 @@ Public Class Converter
                     Timer1.Stop()
                     Converted = 1
                     Me.Show()
-                    Converting.Close()
+                    LoadingFiles.Close()
 
                     Dim MyFile As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo(BaseDir + FirstName + "converting.mp4")
 
@@ -154,7 +154,7 @@ Public Class Converter
                     Timer1.Stop()
                     Converted = 1
                     Me.Show()
-                    Converting.Close()
+                    LoadingFiles.Close()
 
                     Dim MyFile As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo(BaseDir + FirstName + "converting.mp4")
 
@@ -196,7 +196,7 @@ Public Class Converter
                     Timer1.Stop()
                     Converted = 1
                     Me.Show()
-                    Converting.Close()
+                    LoadingFiles.Close()
 
                     ' The upper-case extension still matches, because Windows file names are not
                     ' case sensitive.
@@ -238,7 +238,7 @@ Public Class Converter
                     Timer1.Stop()
                     Converted = 1
                     Me.Show()
-                    Converting.Close()
+                    LoadingFiles.Close()
 
                     Dim MyFile As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo(BaseDir + FirstName + "converting.3gp")
 
@@ -279,7 +279,7 @@ Public Class Converter
                     Timer1.Stop()
                     Converted = 1
                     Me.Show()
-                    Converting.Close()
+                    LoadingFiles.Close()
 
                     Dim MyFile As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo(BaseDir + FirstName + "converting.avi")
 
@@ -321,7 +321,7 @@ Public Class Converter
                     Converted = 1
 
                     Me.Show()
-                    Converting.Close()
+                    LoadingFiles.Close()
 
                     Dim MyFile As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo(BaseDir + FirstName + "converting.mp3")
 
@@ -401,13 +401,13 @@ Public Class Converter
                     ' The first tick comes 5000 ms later. By then the rename and process start
                     ' below have already run on this thread.
                     Timer1.Start()
-                    Converting.Show()
+                    LoadingFiles.Show()
 
 
                     ' The main form stays hidden until Timer1_Tick sees the output and shows it
                     ' again.
                     Me.Hide()
-                    Converting.BringToFront()
+                    LoadingFiles.BringToFront()
                     ' The encoder arguments pass bare file names without quotes, so a space would
                     ' split them into separate arguments. The source is renamed to its space-free
                     ' name first. Timer1_Tick renames it back.
@@ -447,11 +447,11 @@ Public Class Converter
                     Dim horse As String = Me.TextBox1.Text
                     Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
                     Timer1.Start()
-                    Converting.Show()
-                    Converting.BringToFront()
+                    LoadingFiles.Show()
+                    LoadingFiles.BringToFront()
 
                     Me.Hide()
-                    Converting.BringToFront()
+                    LoadingFiles.BringToFront()
                     If FirstName.Contains(" ") Then
                         My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
 
@@ -481,10 +481,10 @@ Public Class Converter
                     Dim horse As String = Me.TextBox1.Text
                     Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
                     Timer1.Start()
-                    Converting.Show()
-                    Converting.BringToFront()
+                    LoadingFiles.Show()
+                    LoadingFiles.BringToFront()
                     Me.Hide()
-                    Converting.BringToFront()
+                    LoadingFiles.BringToFront()
                     If FirstName.Contains(" ") Then
                         My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
                     End If
@@ -514,10 +514,10 @@ Public Class Converter
                     Dim horse As String = Me.TextBox1.Text
                     Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
                     Timer1.Start()
-                    Converting.Show()
-                    Converting.BringToFront()
+                    LoadingFiles.Show()
+                    LoadingFiles.BringToFront()
                     Me.Hide()
-                    Converting.BringToFront()
+                    LoadingFiles.BringToFront()
                     If FirstName.Contains(" ") Then
                         My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
                     End If
@@ -548,11 +548,11 @@ Public Class Converter
                     Dim horse As String = Me.TextBox1.Text
                     Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
                     Timer1.Start()
-                    Converting.Show()
-                    Converting.BringToFront()
+                    LoadingFiles.Show()
+                    LoadingFiles.BringToFront()
 
                     Me.Hide()
-                    Converting.BringToFront()
+                    LoadingFiles.BringToFront()
                     If FirstName.Contains(" ") Then
                         My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
                     End If
@@ -582,10 +582,10 @@ Public Class Converter
                     Dim horse As String = Me.TextBox1.Text
                     Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
                     Timer1.Start()
-                    Converting.Show()
-                    Converting.BringToFront()
+                    LoadingFiles.Show()
+                    LoadingFiles.BringToFront()
                     Me.Hide()
-                    Converting.BringToFront()
+                    LoadingFiles.BringToFront()
                     If FirstName.Contains(" ") Then
                         My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
                     End If
@@ -616,10 +616,10 @@ Public Class Converter
                     Dim horse As String = Me.TextBox1.Text
                     Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
                     Timer1.Start()
-                    Converting.Show()
-                    Converting.BringToFront()
+                    LoadingFiles.Show()
+                    LoadingFiles.BringToFront()
                     Me.Hide()
-                    Converting.BringToFront()
+                    LoadingFiles.BringToFront()
                     If FirstName.Contains(" ") Then
                         My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
                     End If

@@ -91,6 +91,8 @@ Partial Public Class Form1
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Stops a pending transfer so it does not keep writing after the form closes.
         web.CancelAsync()
+        ' Puts the earlier system proxy setting back and closes the capturing proxy.
+        capturer.Break()
     End Sub
 
     ''' <summary>

@@ -643,7 +643,6 @@ Partial Public Class Form1
     Dim ApplicationDirectory As String = Application.ExecutablePath
     Dim AppDirect As String = ApplicationDirectory.Replace("Video Download Converter.EXE", "")
     Dim appdirect3 As String = AppDirect.Replace("Video Download Converter.exe", "")
-    Dim web As New System.Net.WebClient
     Dim downloadmaker As New VideoDownloaderForm
     Dim WithEvents capturer As New ProxyServerCapturer()
     Dim tickCount As Int32 = 0

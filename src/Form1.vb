@@ -45,7 +45,7 @@ Partial Public Class Form1
     ''' Assigning a new WebClient to this WithEvents field moves every Handles-clause handler from
     ''' the old instance to the new one. The old instance is only unhooked, not disposed.
     ''' </summary>
-    Dim WithEvents web As System.Net.WebClient
+    Dim WithEvents web As New System.Net.WebClient
     Public downloadurl As String
 
 #Region "Form1 Functions"

@@ -1,3 +1,4 @@
+Namespace Proxy
 ''' <summary>
 ''' Parses the request line of an HTTP header. IsValid reflects the outcome of the last Parse call.
 ''' </summary>
@@ -178,3 +179,4 @@ Public Class HttpRequestStatus
         Return New HttpRequestStatus
     End Function
 End Class
+End Namespace

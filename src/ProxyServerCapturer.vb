@@ -368,7 +368,7 @@ Public Class ProxySettings
 		Public ftValue As IntPtr
 
 		''' <summary>
-		''' The value is written as a 32-bit number.
+		''' Flags are written as a 32-bit number, string pointers whole as 64 bits.
 		''' </summary>
 		Public Function GetBytes() As Byte()
 			Dim buf(12) As Byte
@@ -376,9 +376,9 @@ Public Class ProxySettings
 			BitConverter.GetBytes(dwOption).CopyTo(buf, 0)
 			Select Case dwOption
 				Case ProxySettings.InetOptions.INTERNET_PER_CONN_PROXY_BYPASS
-					BitConverter.GetBytes(pszValue.ToInt32).CopyTo(buf, 4)
+					BitConverter.GetBytes(pszValue.ToInt64).CopyTo(buf, 4)
 				Case ProxySettings.InetOptions.INTERNET_PER_CONN_PROXY_SERVER
-					BitConverter.GetBytes(pszValue.ToInt32).CopyTo(buf, 4)
+					BitConverter.GetBytes(pszValue.ToInt64).CopyTo(buf, 4)
 				Case ProxySettings.InetOptions.INTERNET_PER_CONN_FLAGS
 					BitConverter.GetBytes(dwValue).CopyTo(buf, 4)
 			End Select
@@ -448,8 +448,9 @@ Public Class ProxySettings
 	End Function
 
 	Public Sub SetCurrent()
-		' The handle itself is opened with access type 1, INTERNET_OPEN_TYPE_DIRECT.
-		Dim hInternet As IntPtr = InternetOpen(Diagnostics.Process.GetCurrentProcess().MainModule.FileName, 1, Nothing, Nothing, 0)
+		' The handle itself is opened with access type 1, INTERNET_OPEN_TYPE_DIRECT, which ignores
+		' the proxy name and bypass list; they are "" because Mono can't pass Nothing for them.
+		Dim hInternet As IntPtr = InternetOpen(Diagnostics.Process.GetCurrentProcess().MainModule.FileName, 1, "", "", 0)
 
 		Dim p As IntPtr
 		Dim OptionList As New INTERNET_PER_CONN_OPTION_LIST

@@ -363,6 +363,7 @@ Namespace Proxy
 					End If
 
 					RaiseEvent HttpCommunicationEvent(Me, New HttpCommunicationEventArgs(CType(state.request.Clone(), HttpRequest), redir, CType(state.response.Clone(), HttpResponse)))
+					m_History.Add(state)
 				End If
 			End If
 			RaiseEvent HttpCommunicationLogEvent(Me, New HttpCommunicationEventArgs(CType(state.request.Clone(), HttpRequest), CType(state.response.Clone(), HttpResponse)))
