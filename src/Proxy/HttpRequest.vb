@@ -326,6 +326,26 @@ Partial Public Class HttpRequest
 #End Region
 
 #Region "Create new instance and copy"
+	''' <summary>
+	''' Return shallow copy of request
+	''' </summary>
+	''' <returns>Shallow copy of request</returns>
+	''' <remarks>Differs from underlying method in that the URL, host, header fields, body and
+	''' identifier are copied</remarks>
+	Public Overrides Function Clone() As Object
+		Dim copy As HttpRequest = MyBase.Clone()
+
+		If (Not m_HeaderFields Is Nothing) Then
+			copy.m_HeaderFields = New Dictionary(Of String, String)(m_HeaderFields)
+		End If
+		copy.m_Url = m_Url
+		copy.m_Host = m_Host
+		copy.m_MessageBody = m_MessageBody
+		copy.m_GUID = m_GUID
+
+		Return copy
+	End Function
+
     Protected Overrides Function CreateInstance() As Object
         Return New HttpRequest
     End Function
