@@ -256,6 +256,16 @@ Namespace DevComponents.DotNetBar
             SubItems = New SubItemsCollection(Me)
         End Sub
 
+        ''' <summary>
+        ''' The handle is made with the parent's, on its thread, so that InvokeRequired sends other
+        ''' threads there even while the button is hidden; Mono answers False for a control that
+        ''' has no handle yet.
+        ''' </summary>
+        Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
+            MyBase.OnParentChanged(e)
+            If Parent IsNot Nothing Then AddHandler Parent.HandleCreated, Sub() If Not IsHandleCreated Then CreateHandle()
+        End Sub
+
         Public ReadOnly Property SubItems As SubItemsCollection
         Public Property AutoExpandOnClick As Boolean
         Public Property ColorTable As eButtonColor

@@ -26,13 +26,13 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal item As BaseItem)
-            item.Container = Me
+            item.ParentCollection = Me
             MyBase.InsertItem(index, item)
             RaiseEvent Changed(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub RemoveItem(ByVal index As Integer)
-            Me(index).Container = Nothing
+            Me(index).ParentCollection = Nothing
             MyBase.RemoveItem(index)
             RaiseEvent Changed(Me, EventArgs.Empty)
         End Sub
@@ -45,7 +45,7 @@ Namespace DevComponents.DotNetBar
         Private m_Text As String = ""
         Private m_Visible As Boolean = True
         Private m_Enabled As Boolean = True
-        Friend Container As SubItemsCollection
+        Friend ParentCollection As SubItemsCollection
         ''' <summary>The tool strip items that show this item.</summary>
         Protected ReadOnly Views As New List(Of ToolStripItem)
 
@@ -217,8 +217,8 @@ Namespace DevComponents.DotNetBar
             End Get
             Set(ByVal value As Boolean)
                 If value = m_Checked Then Return
-                If value AndAlso CheckBoxStyle = eCheckBoxStyle.RadioButton AndAlso Container IsNot Nothing Then
-                    For Each other As BaseItem In Container
+                If value AndAlso CheckBoxStyle = eCheckBoxStyle.RadioButton AndAlso ParentCollection IsNot Nothing Then
+                    For Each other As BaseItem In ParentCollection
                         Dim radio As CheckBoxItem = TryCast(other, CheckBoxItem)
                         If radio IsNot Nothing AndAlso radio IsNot Me AndAlso radio.CheckBoxStyle = eCheckBoxStyle.RadioButton Then
                             radio.Checked = False
@@ -409,7 +409,7 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Protected Overrides Sub OnTextChanged()
-            Dim bar As Bar = If(Container Is Nothing, Nothing, TryCast(Container.Owner, Bar))
+            Dim bar As Bar = If(ParentCollection Is Nothing, Nothing, TryCast(ParentCollection.Owner, Bar))
             If bar IsNot Nothing AndAlso bar.AutoSyncBarCaption Then bar.Text = Text
         End Sub
     End Class
