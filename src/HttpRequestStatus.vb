@@ -171,7 +171,9 @@ Public Class HttpRequestStatus
         c.m_HttpVersion = CStr(Me.m_HttpVersion.Clone)
         c.m_IsValid = Me.m_IsValid
 
-        If Not Me.m_RequestedPath Is Nothing Then c.m_RequestedPath = New UriBuilder(Me.m_RequestedPath).Uri
+        ' A Uri never changes, so the clone shares it; UriBuilder would throw for a relative
+        ' path such as the "127.0.0.1:443" of a CONNECT.
+        c.m_RequestedPath = Me.m_RequestedPath
         Return c
     End Function
 

@@ -5,7 +5,7 @@ Namespace Proxy
 	''' One connection from the browser (sourceSocket) and, once opened, the connection to the
 	''' server or upstream proxy (destSocket). Derived classes start with StartHandshake; StartRelay
 	''' then tunnels raw bytes both ways until either side closes. Dispose closes both sockets and
-	''' hands the client to the destroyer, once.
+	''' hands the client to the destroyer.
 	''' </summary>
 	Public MustInherit Class Client
 		Implements IDisposable
@@ -72,20 +72,28 @@ Namespace Proxy
 			Dispose()
 		End Sub
 
+		''' <summary>
+		''' Closes the sockets the first time. Every call hands the client to the destroyer, so
+		''' that Listener.DisposeAllClients, which holds its list while it loops, removes a client
+		''' whose first Dispose on another thread is still waiting for that list.
+		''' </summary>
 		Protected Overridable Sub Dispose(ByVal disposing As Boolean)
+			Dim first As Boolean
 			SyncLock Me
-				If disposed Then Return
+				first = Not disposed
 				disposed = True
 			End SyncLock
-			For Each s As Socket In New Socket() {sourceSocket, destSocket}
-				If s IsNot Nothing Then
-					Try
-						s.Shutdown(SocketShutdown.Both)
-					Catch ex As Exception
-					End Try
-					s.Close()
-				End If
-			Next
+			If first Then
+				For Each s As Socket In New Socket() {sourceSocket, destSocket}
+					If s IsNot Nothing Then
+						Try
+							s.Shutdown(SocketShutdown.Both)
+						Catch ex As Exception
+						End Try
+						s.Close()
+					End If
+				Next
+			End If
 			m_Destroyer(Me)
 		End Sub
 
