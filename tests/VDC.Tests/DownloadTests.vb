@@ -1,0 +1,85 @@
+Imports VDC
+
+Public Class DownloadTests
+    ''' <summary>On the UI thread: fetches the path through the proxy and waits for its entry under Download Now.</summary>
+    Friend Shared Sub Detect(ByVal form As Form1, ByVal url As String)
+        Dim count = form.ButtonX1.SubItems.Count
+        Dim fetch As New Threading.Thread(Sub() Http.ProxyGet(url))
+        fetch.Start()
+        Gui.WaitFor(Function() form.ButtonX1.SubItems.Count = count + 1)
+    End Sub
+
+    ''' <summary>On the UI thread: clicks the entry and answers the folder dialog with OK.</summary>
+    Friend Shared Sub Queue(ByVal form As Form1, ByVal index As Integer)
+        Gui.AnswerNextDialog("OK")
+        form.ButtonX1.SubItems(index).RaiseClick()
+    End Sub
+
+    Friend Shared Function RandomBytes(ByVal count As Integer) As Byte()
+        Dim bytes(count - 1) As Byte
+        Dim random As New Random(count)
+        random.NextBytes(bytes)
+        Return bytes
+    End Function
+
+    <Fact>
+    Public Sub AClickedVideoIsQueuedDownloadedAndListed()
+        Dim clip = RandomBytes(200000)
+        Using server As New WebServer()
+            server.Serve("/clip.flv", "video/x-flv", clip)
+            Gui.Run(Sub()
+                        Dim form = MainWindow.Open()
+                        Try
+                            form.CheckBoxItem2.Checked = False
+                            Dim progress As New List(Of Integer)
+                            AddHandler MainWindow.Capturer(form).ProgressChangedEvent, Sub(s, e) progress.Add(e.ProgressPercentage)
+                            Detect(form, server.Url("/clip.flv"))
+                            Dim name As String = form.ButtonX1.SubItems(0).Text.Split(" "c)(0)
+                            Queue(form, 0)
+                            Assert.Equal(name, form.ListViewEx1.Items(0).Text & "." & form.ListViewEx1.Items(0).SubItems(1).Text)
+                            Assert.Equal(MainWindow.Documents & "Downloads", form.ListViewEx1.Items(0).SubItems(2).Text)
+                            Assert.False(form.ButtonX1.Visible)
+                            Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0)
+                            Assert.Equal(clip, File.ReadAllBytes(MainWindow.Documents & "Downloads/" & name))
+                            Assert.Contains(name, form.ListBox1.Items.Cast(Of String)())
+                            Assert.Equal("Current Downloads (0)", form.Bar4.Text)
+                            Assert.Contains(100, progress)
+                            Assert.True(progress.Exists(Function(p) p > 0 AndAlso p < 100))
+                        Finally
+                            form.Close()
+                        End Try
+                    End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AFailedDownloadAnsweredNoLosesItsRowAndPartialFileAndTheNextOneStarts()
+        Dim broken = RandomBytes(4000), clip = RandomBytes(3000)
+        Using server As New WebServer()
+            server.Serve("/broken.flv", "video/x-flv", broken)
+            server.Serve("/clip.mp4", "video/mp4", clip)
+            Gui.Run(Sub()
+                        Dim form = MainWindow.Open()
+                        Try
+                            form.CheckBoxItem2.Checked = False
+                            Detect(form, server.Url("/broken.flv"))
+                            Detect(form, server.Url("/clip.mp4"))
+                            Dim brokenName As String = form.ButtonX1.SubItems(0).Text.Split(" "c)(0)
+                            Dim clipName As String = form.ButtonX1.SubItems(1).Text.Split(" "c)(0)
+                            ' A partial file left by an earlier try makes this one fail.
+                            File.WriteAllBytes(MainWindow.Documents & "Downloads/" & brokenName, New Byte(9) {})
+                            Dim asked As String = Nothing
+                            Gui.AnswerNextDialog("No", Sub(dialog) asked = dialog.Text)
+                            Queue(form, 0)
+                            Queue(form, 0)
+                            Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0)
+                            Assert.Equal("Downloading Error", asked)
+                            Assert.False(File.Exists(MainWindow.Documents & "Downloads/" & brokenName))
+                            Assert.Equal(clip, File.ReadAllBytes(MainWindow.Documents & "Downloads/" & clipName))
+                        Finally
+                            form.Close()
+                        End Try
+                    End Sub)
+        End Using
+    End Sub
+End Class
