@@ -6,6 +6,18 @@ Namespace DevComponents.DotNetBar
         Inherits Form
 
         Public Property EnableGlass As Boolean
+
+        ''' <summary>
+        ''' Hiding a modal window ends its ShowDialog through DialogResult, as on Windows; Mono's
+        ''' own Hide would leave the windows it disabled for the dialog disabled.
+        ''' </summary>
+        Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
+            If Not value AndAlso Modal AndAlso DialogResult = DialogResult.None Then
+                DialogResult = DialogResult.Cancel
+            Else
+                MyBase.SetVisibleCore(value)
+            End If
+        End Sub
     End Class
 
     Public Class LabelX

@@ -82,4 +82,24 @@ Public Class DownloadTests
                     End Sub)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TheProgramQuitsWhenTheQueueEmptiesWithExitAfterDownloadsOn()
+        Using server As New WebServer()
+            server.Serve("/clip.flv", "video/x-flv", RandomBytes(1000))
+            Gui.Run(Sub()
+                        Dim form = MainWindow.Open()
+                        Try
+                            form.CheckBoxItem2.Checked = False
+                            form.CheckBoxItem3.Checked = True
+                            Detect(form, server.Url("/clip.flv"))
+                            Queue(form, 0)
+                            Gui.WaitFor(Function() Not form.Visible)
+                        Finally
+                            form.Close()
+                        End Try
+                    End Sub)
+        End Using
+        Assert.Throws(Of Net.Sockets.SocketException)(Function() New Net.Sockets.TcpClient("127.0.0.1", 10101))
+    End Sub
 End Class

@@ -16,7 +16,10 @@ Public Module Gui
                                      m_Invoker = New Control()
                                      m_Invoker.CreateControl()
                                      ready.Set()
-                                     Application.Run()
+                                     ' Application.Exit, as the program's Exit does, ends a loop; the next one starts.
+                                     Do
+                                         Application.Run()
+                                     Loop
                                  End Sub)
         thread.IsBackground = True
         thread.SetApartmentState(ApartmentState.STA)
