@@ -151,7 +151,7 @@ Namespace DevComponents.DotNetBar
     Public Class RibbonControl
         Inherits ContainerControl
 
-        Private ReadOnly m_Tabs As New ToolStrip() With {.GripStyle = ToolStripGripStyle.Hidden, .Dock = DockStyle.Top}
+        Private ReadOnly m_Tabs As New ToolStrip() With {.GripStyle = ToolStripGripStyle.Hidden, .Dock = DockStyle.Top, .LayoutStyle = ToolStripLayoutStyle.Flow}
         Private m_Selected As RibbonPanel
         Private m_ColorTable As Rendering.eOffice2007ColorScheme
 

@@ -419,8 +419,19 @@ Namespace DevComponents.DotNetBar
         Inherits ButtonItem
 
         Private m_Panel As RibbonPanel
+        Private m_Checked As Boolean
 
+        ''' <summary>Checking a tab selects it; the tab checked last is the one shown.</summary>
         Public Property Checked As Boolean
+            Get
+                Return m_Checked
+            End Get
+            Set(ByVal value As Boolean)
+                If value = m_Checked Then Return
+                m_Checked = value
+                If value Then OnTextChanged()
+            End Set
+        End Property
 
         Public Property Panel As RibbonPanel
             Get
@@ -435,7 +446,9 @@ Namespace DevComponents.DotNetBar
 
         Protected Overrides Sub OnTextChanged()
             Dim ribbon As RibbonControl = If(m_Panel Is Nothing, Nothing, TryCast(m_Panel.Parent, RibbonControl))
-            If ribbon IsNot Nothing Then ribbon.RefreshTabs()
+            If ribbon Is Nothing Then Return
+            If m_Checked Then ribbon.SelectPanel(m_Panel)
+            ribbon.RefreshTabs()
         End Sub
     End Class
 
