@@ -3,45 +3,33 @@ Imports System.Text
 Imports VDC
 
 Public Class CaptureTests
-    Private Shared Function RandomBytes(ByVal count As Integer) As Byte()
-        Dim bytes(count - 1) As Byte
-        Dim random As New Random(count)
-        random.NextBytes(bytes)
-        Return bytes
-    End Function
-
     <Fact>
     Public Sub RelaysByteForByteOnAKeptAliveConnectionAndListsOnlyTheVideos()
-        Dim clip = RandomBytes(300000), movie = RandomBytes(5000), page = Encoding.ASCII.GetBytes("<html>page</html>")
+        Dim clip = DownloadTests.RandomBytes(300000), movie = DownloadTests.RandomBytes(5000), page = Encoding.ASCII.GetBytes("<html>page</html>")
         Using server As New WebServer()
             server.Serve("/page.html", "text/html", page)
             server.Serve("/clip.flv", "video/x-flv", clip)
             server.Serve("/movie.mp4", "application/octet-stream", movie)
             server.Serve("/notes.txt", "application/octet-stream", page)
-            Gui.Run(Sub()
-                        Dim form = MainWindow.Open()
-                        Try
-                            Dim bodies As New List(Of Byte())
-                            Dim browser As New Threading.Thread(Sub()
-                                                                     Using client As New TcpClient("127.0.0.1", 10101)
-                                                                         For Each path In {"/page.html", "/clip.flv", "/movie.mp4", "/notes.txt"}
-                                                                             bodies.Add(Http.Exchange(client.GetStream(), server.Url(path)))
-                                                                         Next
-                                                                     End Using
-                                                                 End Sub)
-                            browser.Start()
-                            Gui.WaitFor(Function() Not browser.IsAlive)
-                            Assert.Equal(page, bodies(0))
-                            Assert.Equal(clip, bodies(1))
-                            Assert.Equal(movie, bodies(2))
-                            Gui.WaitFor(Function() form.ButtonX1.SubItems.Count = 2)
-                            Assert.EndsWith("_127.0.0.1:18765.flv  292 KBytes", form.ButtonX1.SubItems(0).Text)
-                            Assert.EndsWith(".mp4  4.8 KBytes", form.ButtonX1.SubItems(1).Text)
-                            Assert.True(form.ButtonX1.Visible)
-                        Finally
-                            form.Close()
-                        End Try
-                    End Sub)
+            MainWindow.Use(Sub(form)
+                Dim bodies As New List(Of Byte())
+                Dim browser As New Threading.Thread(Sub()
+                                                         Using client As New TcpClient("127.0.0.1", 10101)
+                                                             For Each path In {"/page.html", "/clip.flv", "/movie.mp4", "/notes.txt"}
+                                                                 bodies.Add(Http.Exchange(client.GetStream(), server.Url(path)))
+                                                             Next
+                                                         End Using
+                                                     End Sub)
+                browser.Start()
+                Gui.WaitFor(Function() Not browser.IsAlive)
+                Assert.Equal(page, bodies(0))
+                Assert.Equal(clip, bodies(1))
+                Assert.Equal(movie, bodies(2))
+                Gui.WaitFor(Function() form.ButtonX1.SubItems.Count = 2)
+                Assert.EndsWith("_127.0.0.1:18765.flv  292 KBytes", form.ButtonX1.SubItems(0).Text)
+                Assert.EndsWith(".mp4  4.8 KBytes", form.ButtonX1.SubItems(1).Text)
+                Assert.True(form.ButtonX1.Visible)
+            End Sub)
         End Using
     End Sub
 
@@ -95,7 +83,7 @@ Public Class CaptureTests
     Public Sub AVideoReachedThroughA301OnTheSameConnectionCarriesTheRedirect()
         Using server As New WebServer()
             server.Serve("/old", "text/html", New Byte() {}, 301, server.Url("/new.flv"))
-            server.Serve("/new.flv", "video/x-flv", RandomBytes(100))
+            server.Serve("/new.flv", "video/x-flv", DownloadTests.RandomBytes(100))
             Dim listener As New Proxy.HttpListener(Net.IPAddress.Loopback, 10102)
             Dim redirects As New List(Of Uri)
             AddHandler listener.HttpCommunicationEvent, Sub(sender, args)

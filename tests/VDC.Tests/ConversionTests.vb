@@ -22,22 +22,17 @@ Public Class ConversionTests
     Public Sub ADownloadedVideoIsConvertedAndFiled(ByVal format As Integer, ByVal extension As String)
         Using server As New WebServer()
             server.Serve("/clip.flv", "video/x-flv", SampleVideo)
-            Gui.Run(Sub()
-                        Dim form = MainWindow.Open()
-                        Try
-                            form.CheckBoxItem2.Checked = True
-                            form.ComboBoxItem1.SelectedIndex = format
-                            DownloadTests.Detect(form, server.Url("/clip.flv"))
-                            Dim name As String = Path.GetFileNameWithoutExtension(form.ButtonX1.SubItems(0).Text.Split(" "c)(0))
-                            DownloadTests.Queue(form, 0)
-                            Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0, 60)
-                            Dim converted As String = MainWindow.Documents & "Conversions/" & name & extension
-                            Assert.True(File.Exists(converted), converted)
-                            Assert.True(New FileInfo(converted).Length > 0)
-                        Finally
-                            form.Close()
-                        End Try
-                    End Sub)
+            MainWindow.Use(Sub(form)
+                form.CheckBoxItem2.Checked = True
+                form.ComboBoxItem1.SelectedIndex = format
+                DownloadTests.Detect(form, server.Url("/clip.flv"))
+                Dim name As String = Path.GetFileNameWithoutExtension(form.ButtonX1.SubItems(0).Text.Split(" "c)(0))
+                DownloadTests.Queue(form, 0)
+                Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0, 60)
+                Dim converted As String = MainWindow.Documents & "Conversions/" & name & extension
+                Assert.True(File.Exists(converted), converted)
+                Assert.True(New FileInfo(converted).Length > 0)
+            End Sub)
         End Using
     End Sub
 
@@ -48,22 +43,17 @@ Public Class ConversionTests
         VDC.My.MySettings.Default.iTunesFolder = iTunes
         Using server As New WebServer()
             server.Serve("/clip.flv", "video/x-flv", SampleVideo)
-            Gui.Run(Sub()
-                        Dim form = MainWindow.Open()
-                        Try
-                            form.CheckBoxItem2.Checked = True
-                            form.CheckBoxItem1.Checked = True
-                            form.ComboBoxItem1.SelectedIndex = 1
-                            DownloadTests.Detect(form, server.Url("/clip.flv"))
-                            Dim name As String = Path.GetFileNameWithoutExtension(form.ButtonX1.SubItems(0).Text.Split(" "c)(0))
-                            DownloadTests.Queue(form, 0)
-                            Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0, 60)
-                            Assert.True(File.Exists(Path.Combine(iTunes, name & ".mp4")))
-                        Finally
-                            form.CheckBoxItem1.Checked = False
-                            form.Close()
-                        End Try
-                    End Sub)
+            MainWindow.Use(Sub(form)
+                form.CheckBoxItem2.Checked = True
+                form.CheckBoxItem1.Checked = True
+                form.ComboBoxItem1.SelectedIndex = 1
+                DownloadTests.Detect(form, server.Url("/clip.flv"))
+                Dim name As String = Path.GetFileNameWithoutExtension(form.ButtonX1.SubItems(0).Text.Split(" "c)(0))
+                DownloadTests.Queue(form, 0)
+                Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0, 60)
+                Assert.True(File.Exists(Path.Combine(iTunes, name & ".mp4")))
+                form.CheckBoxItem1.Checked = False
+            End Sub)
         End Using
     End Sub
 
@@ -71,22 +61,17 @@ Public Class ConversionTests
     Public Sub AVideoThatFfmpegCannotReadEndsInTheFailureMessage()
         Using server As New WebServer()
             server.Serve("/clip.flv", "video/x-flv", DownloadTests.RandomBytes(5000))
-            Gui.Run(Sub()
-                        Dim form = MainWindow.Open()
-                        Try
-                            form.CheckBoxItem2.Checked = True
-                            form.ComboBoxItem1.SelectedIndex = 2
-                            DownloadTests.Detect(form, server.Url("/clip.flv"))
-                            DownloadTests.Queue(form, 0)
-                            Dim message As String = Nothing
-                            Gui.AnswerNextDialog("OK", Sub(dialog) message = dialog.Text)
-                            Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0, 60)
-                            Assert.Equal("Converting Error", message)
-                            Assert.Empty(Directory.GetFiles(MainWindow.Documents & "Conversions", "*Converting*"))
-                        Finally
-                            form.Close()
-                        End Try
-                    End Sub)
+            MainWindow.Use(Sub(form)
+                form.CheckBoxItem2.Checked = True
+                form.ComboBoxItem1.SelectedIndex = 2
+                DownloadTests.Detect(form, server.Url("/clip.flv"))
+                DownloadTests.Queue(form, 0)
+                Dim message As String = Nothing
+                Gui.AnswerNextDialog("OK", Sub(dialog) message = dialog.Text)
+                Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0, 60)
+                Assert.Equal("Converting Error", message)
+                Assert.Empty(Directory.GetFiles(MainWindow.Documents & "Conversions", "*Converting*"))
+            End Sub)
         End Using
     End Sub
 End Class

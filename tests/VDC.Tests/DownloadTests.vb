@@ -1,8 +1,17 @@
 Imports VDC
 
 Public Class DownloadTests
-    ''' <summary>On the UI thread: fetches the path through the proxy and waits for its entry under Download Now.</summary>
+    Private Shared lastDetected As Date
+
+    ''' <summary>
+    ''' On the UI thread: fetches the path through the proxy and waits for its entry under Download
+    ''' Now. Videos are named after the second they are seen in, so each is seen in a second of its own.
+    ''' </summary>
     Friend Shared Sub Detect(ByVal form As Form1, ByVal url As String)
+        While Now.ToString("HHmmss") = lastDetected.ToString("HHmmss")
+            Threading.Thread.Sleep(50)
+        End While
+        lastDetected = Now
         Dim count = form.ButtonX1.SubItems.Count
         Dim fetch As New Threading.Thread(Sub() Http.ProxyGet(url))
         fetch.Start()
@@ -27,28 +36,23 @@ Public Class DownloadTests
         Dim clip = RandomBytes(200000)
         Using server As New WebServer()
             server.Serve("/clip.flv", "video/x-flv", clip)
-            Gui.Run(Sub()
-                        Dim form = MainWindow.Open()
-                        Try
-                            form.CheckBoxItem2.Checked = False
-                            Dim progress As New List(Of Integer)
-                            AddHandler MainWindow.Capturer(form).ProgressChangedEvent, Sub(s, e) progress.Add(e.ProgressPercentage)
-                            Detect(form, server.Url("/clip.flv"))
-                            Dim name As String = form.ButtonX1.SubItems(0).Text.Split(" "c)(0)
-                            Queue(form, 0)
-                            Assert.Equal(name, form.ListViewEx1.Items(0).Text & "." & form.ListViewEx1.Items(0).SubItems(1).Text)
-                            Assert.Equal(MainWindow.Documents & "Downloads", form.ListViewEx1.Items(0).SubItems(2).Text)
-                            Assert.False(form.ButtonX1.Visible)
-                            Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0)
-                            Assert.Equal(clip, File.ReadAllBytes(MainWindow.Documents & "Downloads/" & name))
-                            Assert.Contains(name, form.ListBox1.Items.Cast(Of String)())
-                            Assert.Equal("Current Downloads (0)", form.Bar4.Text)
-                            Assert.Contains(100, progress)
-                            Assert.True(progress.Exists(Function(p) p > 0 AndAlso p < 100))
-                        Finally
-                            form.Close()
-                        End Try
-                    End Sub)
+            MainWindow.Use(Sub(form)
+                form.CheckBoxItem2.Checked = False
+                Dim progress As New List(Of Integer)
+                AddHandler MainWindow.Capturer(form).ProgressChangedEvent, Sub(s, e) progress.Add(e.ProgressPercentage)
+                Detect(form, server.Url("/clip.flv"))
+                Dim name As String = form.ButtonX1.SubItems(0).Text.Split(" "c)(0)
+                Queue(form, 0)
+                Assert.Equal(name, form.ListViewEx1.Items(0).Text & "." & form.ListViewEx1.Items(0).SubItems(1).Text)
+                Assert.Equal(MainWindow.Documents & "Downloads", form.ListViewEx1.Items(0).SubItems(2).Text)
+                Assert.False(form.ButtonX1.Visible)
+                Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0)
+                Assert.Equal(clip, File.ReadAllBytes(MainWindow.Documents & "Downloads/" & name))
+                Assert.Contains(name, form.ListBox1.Items.Cast(Of String)())
+                Assert.Equal("Current Downloads (0)", form.Bar4.Text)
+                Assert.Contains(100, progress)
+                Assert.True(progress.Exists(Function(p) p > 0 AndAlso p < 100))
+            End Sub)
         End Using
     End Sub
 
@@ -58,28 +62,23 @@ Public Class DownloadTests
         Using server As New WebServer()
             server.Serve("/broken.flv", "video/x-flv", broken)
             server.Serve("/clip.mp4", "video/mp4", clip)
-            Gui.Run(Sub()
-                        Dim form = MainWindow.Open()
-                        Try
-                            form.CheckBoxItem2.Checked = False
-                            Detect(form, server.Url("/broken.flv"))
-                            Detect(form, server.Url("/clip.mp4"))
-                            Dim brokenName As String = form.ButtonX1.SubItems(0).Text.Split(" "c)(0)
-                            Dim clipName As String = form.ButtonX1.SubItems(1).Text.Split(" "c)(0)
-                            ' A partial file left by an earlier try makes this one fail.
-                            File.WriteAllBytes(MainWindow.Documents & "Downloads/" & brokenName, New Byte(9) {})
-                            Dim asked As String = Nothing
-                            Gui.AnswerNextDialog("No", Sub(dialog) asked = dialog.Text)
-                            Queue(form, 0)
-                            Queue(form, 0)
-                            Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0)
-                            Assert.Equal("Downloading Error", asked)
-                            Assert.False(File.Exists(MainWindow.Documents & "Downloads/" & brokenName))
-                            Assert.Equal(clip, File.ReadAllBytes(MainWindow.Documents & "Downloads/" & clipName))
-                        Finally
-                            form.Close()
-                        End Try
-                    End Sub)
+            MainWindow.Use(Sub(form)
+                form.CheckBoxItem2.Checked = False
+                Detect(form, server.Url("/broken.flv"))
+                Detect(form, server.Url("/clip.mp4"))
+                Dim brokenName As String = form.ButtonX1.SubItems(0).Text.Split(" "c)(0)
+                Dim clipName As String = form.ButtonX1.SubItems(1).Text.Split(" "c)(0)
+                ' A partial file left by an earlier try makes this one fail.
+                File.WriteAllBytes(MainWindow.Documents & "Downloads/" & brokenName, New Byte(9) {})
+                Dim asked As String = Nothing
+                Gui.AnswerNextDialog("No", Sub(dialog) asked = dialog.Text)
+                Queue(form, 0)
+                Queue(form, 0)
+                Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0)
+                Assert.Equal("Downloading Error", asked)
+                Assert.False(File.Exists(MainWindow.Documents & "Downloads/" & brokenName))
+                Assert.Equal(clip, File.ReadAllBytes(MainWindow.Documents & "Downloads/" & clipName))
+            End Sub)
         End Using
     End Sub
 
@@ -87,18 +86,13 @@ Public Class DownloadTests
     Public Sub TheProgramQuitsWhenTheQueueEmptiesWithExitAfterDownloadsOn()
         Using server As New WebServer()
             server.Serve("/clip.flv", "video/x-flv", RandomBytes(1000))
-            Gui.Run(Sub()
-                        Dim form = MainWindow.Open()
-                        Try
-                            form.CheckBoxItem2.Checked = False
-                            form.CheckBoxItem3.Checked = True
-                            Detect(form, server.Url("/clip.flv"))
-                            Queue(form, 0)
-                            Gui.WaitFor(Function() Not form.Visible)
-                        Finally
-                            form.Close()
-                        End Try
-                    End Sub)
+            MainWindow.Use(Sub(form)
+                form.CheckBoxItem2.Checked = False
+                form.CheckBoxItem3.Checked = True
+                Detect(form, server.Url("/clip.flv"))
+                Queue(form, 0)
+                Gui.WaitFor(Function() Not form.Visible)
+            End Sub)
         End Using
         Assert.Throws(Of Net.Sockets.SocketException)(Function() New Net.Sockets.TcpClient("127.0.0.1", 10101))
     End Sub

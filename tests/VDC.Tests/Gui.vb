@@ -99,6 +99,18 @@ Public Module MainWindow
         Return form
     End Function
 
+    ''' <summary>Runs the action on the UI thread with the main window open, and closes it after.</summary>
+    Public Sub Use(ByVal action As Action(Of VDC.Form1))
+        Gui.Run(Sub()
+                    Dim form = Open()
+                    Try
+                        action(form)
+                    Finally
+                        form.Close()
+                    End Try
+                End Sub)
+    End Sub
+
     Public Function Capturer(ByVal form As VDC.Form1) As VDC.ProxyServerCapturer
         Return GetType(VDC.Form1).GetField("_capturer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)
     End Function

@@ -15,30 +15,25 @@ Public Class MyVideosTests
     <Fact>
     Public Sub PlayAndConvertWorkOnTheListedFiles()
         Dim name As String = "sample_" & Guid.NewGuid().ToString("N").Substring(0, 6)
-        Gui.Run(Sub()
-                    Dim form = MainWindow.Open()
-                    Try
-                        File.WriteAllBytes(MainWindow.Documents & "Downloads/" & name & ".flv", ConversionTests.SampleVideo)
-                        ClickTab(form.TabControl1, "Downloads")
-                        form.ListBox1.SelectedItem = name & ".flv"
-                        Assert.True(form.ButtonItem1.Enabled)
-                        form.ButtonItem1.RaiseClick()
-                        Gui.WaitFor(Function() File.Exists(PlayerLog()) AndAlso File.ReadAllText(PlayerLog()).Contains(name & ".flv /play"))
+        MainWindow.Use(Sub(form)
+            File.WriteAllBytes(MainWindow.Documents & "Downloads/" & name & ".flv", ConversionTests.SampleVideo)
+            ClickTab(form.TabControl1, "Downloads")
+            form.ListBox1.SelectedItem = name & ".flv"
+            Assert.True(form.ButtonItem1.Enabled)
+            form.ButtonItem1.RaiseClick()
+            Gui.WaitFor(Function() File.Exists(PlayerLog()) AndAlso File.ReadAllText(PlayerLog()).Contains(name & ".flv /play"))
 
-                        form.ComboBoxItem1.SelectedIndex = 2
-                        form.ButtonItem6.RaiseClick()
-                        Dim converted As String = MainWindow.Documents & "Conversions/" & name & ".mp4"
-                        Assert.True(File.Exists(converted), converted)
-                        Assert.True(File.Exists(MainWindow.Documents & "Downloads/" & name & ".flv"))
-                        Assert.True(form.Enabled)
+            form.ComboBoxItem1.SelectedIndex = 2
+            form.ButtonItem6.RaiseClick()
+            Dim converted As String = MainWindow.Documents & "Conversions/" & name & ".mp4"
+            Assert.True(File.Exists(converted), converted)
+            Assert.True(File.Exists(MainWindow.Documents & "Downloads/" & name & ".flv"))
+            Assert.True(form.Enabled)
 
-                        ClickTab(form.TabControl1, "Conversions")
-                        form.ListBox2.SelectedItem = name & ".mp4"
-                        form.ButtonItem7.RaiseClick()
-                        Gui.WaitFor(Function() File.ReadAllText(PlayerLog()).Contains(name & ".mp4 /play"))
-                    Finally
-                        form.Close()
-                    End Try
-                End Sub)
+            ClickTab(form.TabControl1, "Conversions")
+            form.ListBox2.SelectedItem = name & ".mp4"
+            form.ButtonItem7.RaiseClick()
+            Gui.WaitFor(Function() File.ReadAllText(PlayerLog()).Contains(name & ".mp4 /play"))
+        End Sub)
     End Sub
 End Class

@@ -16,73 +16,61 @@ Public Class OptionsTests
     <Fact>
     Public Sub EachOptionIsSavedAndKeptForTheNextStart()
         Dim settings = VDC.My.MySettings.Default
-        Gui.Run(Sub()
-                    Dim form = MainWindow.Open()
-                    Try
-                        form.CheckBoxItem2.Checked = False
-                        ClickMenu(form, "Downloads", "Convert Downloaded Videos")
-                        Assert.Equal("Yes", settings.AutoConversion)
-                        ClickMenu(form, "iTunes", "Update iTunes Music Library Automatically")
-                        Assert.Equal(If(form.CheckBoxItem1.Checked, "Yes", "No"), settings.iTunesUpdate)
+        MainWindow.Use(Sub(form)
+            form.CheckBoxItem2.Checked = False
+            ClickMenu(form, "Downloads", "Convert Downloaded Videos")
+            Assert.Equal("Yes", settings.AutoConversion)
+            form.CheckBoxItem1.Checked = False
+            ClickMenu(form, "iTunes", "Update iTunes Music Library Automatically")
+            Assert.Equal("Yes", settings.iTunesUpdate)
+            ClickMenu(form, "iTunes", "Update iTunes Music Library Automatically")
+            Assert.Equal("No", settings.iTunesUpdate)
 
-                        ClickMenu(form, "Application", "Colorscheme", "Blue")
-                        Assert.Equal("Blue", settings.Color)
-                        Assert.Equal(eOffice2007ColorScheme.Blue, form.RibbonControl1.Office2007ColorTable)
-                        ClickMenu(form, "Application", "Colorscheme", "Silver")
-                        Assert.Equal("Silver", settings.Color)
-                        Assert.Equal(eOffice2007ColorScheme.Silver, form.RibbonControl1.Office2007ColorTable)
-                        Assert.False(form.CheckBoxItem6.Checked)
+            ClickMenu(form, "Application", "Colorscheme", "Blue")
+            Assert.Equal("Blue", settings.Color)
+            Assert.Equal(eOffice2007ColorScheme.Blue, form.RibbonControl1.Office2007ColorTable)
+            ClickMenu(form, "Application", "Colorscheme", "Silver")
+            Assert.Equal("Silver", settings.Color)
+            Assert.Equal(eOffice2007ColorScheme.Silver, form.RibbonControl1.Office2007ColorTable)
+            Assert.False(form.CheckBoxItem6.Checked)
 
-                        form.ComboBoxItem1.SelectedIndex = 4
-                        Assert.Equal("4", settings.DefaultFormat)
+            form.ComboBoxItem1.SelectedIndex = 4
+            Assert.Equal("4", settings.DefaultFormat)
 
-                        ' Each Change entry asks for a folder, saves it and shows it.
-                        Dim asked As New List(Of String)
-                        settings.VideoFolder = "before"
-                        Gui.AnswerNextDialog("OK", Sub(dialog) asked.Add(dialog.Text))
-                        form.ComboBoxItem3.SelectedIndex = 0
-                        Assert.Equal(1, form.ComboBoxItem3.SelectedIndex)
-                        Assert.NotEqual("before", settings.VideoFolder)
-                        Assert.Equal(settings.VideoFolder, form.ComboItem17.Text)
-                        settings.ConversionFolder = "before"
-                        Gui.AnswerNextDialog("OK", Sub(dialog) asked.Add(dialog.Text))
-                        form.ComboBoxItem2.SelectedIndex = 0
-                        Assert.NotEqual("before", settings.ConversionFolder)
-                        Assert.Equal(settings.ConversionFolder, form.ComboItem15.Text)
-                        Assert.Equal(2, asked.Count)
-                    Finally
-                        form.Close()
-                    End Try
-                End Sub)
+            ' Each Change entry asks for a folder, saves it and shows it.
+            Dim asked As New List(Of String)
+            settings.VideoFolder = "before"
+            Gui.AnswerNextDialog("OK", Sub(dialog) asked.Add(dialog.Text))
+            form.ComboBoxItem3.SelectedIndex = 0
+            Assert.Equal(1, form.ComboBoxItem3.SelectedIndex)
+            Assert.NotEqual("before", settings.VideoFolder)
+            Assert.Equal(settings.VideoFolder, form.ComboItem17.Text)
+            settings.ConversionFolder = "before"
+            Gui.AnswerNextDialog("OK", Sub(dialog) asked.Add(dialog.Text))
+            form.ComboBoxItem2.SelectedIndex = 0
+            Assert.NotEqual("before", settings.ConversionFolder)
+            Assert.Equal(settings.ConversionFolder, form.ComboItem15.Text)
+            Assert.Equal(2, asked.Count)
+        End Sub)
         Dim saved = {settings.AutoConversion, settings.Color, settings.DefaultFormat, settings.ConversionFolder, settings.iTunesUpdate}
         settings.Reload()
         Assert.Equal(saved, {settings.AutoConversion, settings.Color, settings.DefaultFormat, settings.ConversionFolder, settings.iTunesUpdate})
-        Gui.Run(Sub()
-                    Dim form = MainWindow.Open()
-                    Try
-                        Assert.True(form.CheckBoxItem8.Checked)
-                        Assert.Equal(4, form.ComboBoxItem1.SelectedIndex)
-                    Finally
-                        form.Close()
-                    End Try
-                End Sub)
+        MainWindow.Use(Sub(form)
+            Assert.True(form.CheckBoxItem8.Checked)
+            Assert.Equal(4, form.ComboBoxItem1.SelectedIndex)
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub HelpOpensTheHelpWindowAndExitQuits()
-        Gui.Run(Sub()
-                    Dim form = MainWindow.Open()
-                    Try
-                        Dim title As String = Nothing
-                        Gui.AnswerNextDialog("Close", Sub(dialog) title = dialog.Text)
-                        ClickMenu(form, "Help")
-                        Assert.Equal("Help", title)
-                        ClickMenu(form, "Application", "Exit")
-                        Gui.WaitFor(Function() Not form.Visible)
-                    Finally
-                        form.Close()
-                    End Try
-                End Sub)
+        MainWindow.Use(Sub(form)
+            Dim title As String = Nothing
+            Gui.AnswerNextDialog("Close", Sub(dialog) title = dialog.Text)
+            ClickMenu(form, "Help")
+            Assert.Equal("Help", title)
+            ClickMenu(form, "Application", "Exit")
+            Gui.WaitFor(Function() Not form.Visible)
+        End Sub)
         Assert.Throws(Of Net.Sockets.SocketException)(Function() New Net.Sockets.TcpClient("127.0.0.1", 10101))
     End Sub
 End Class

@@ -40,5 +40,7 @@ Public Class StartTests
         settings.Reload()
         Assert.Equal("Black", settings.Color)
         Assert.Equal(MainWindow.Documents & "Downloads", settings.VideoFolder)
+        settings.iTunesUpdate = "No"
+        settings.Save()
     End Sub
 End Class
