@@ -294,11 +294,16 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Friend Overrides Sub AddViews(ByVal target As ToolStripItemCollection, ByVal inMenu As Boolean)
-            If Caption <> "" Then target.Add(New ToolStripLabel(Caption))
+            If Caption <> "" AndAlso Not inMenu Then target.Add(New ToolStripLabel(Caption))
             MyBase.AddViews(target, inMenu)
         End Sub
 
+        ''' <summary>
+        ''' In a bar, a drop-down list; in a menu, an entry named after the caption whose submenu
+        ''' lists the items, since Mono's list does not take clicks inside a menu.
+        ''' </summary>
         Protected Overrides Function CreateView(ByVal inMenu As Boolean) As ToolStripItem
+            If inMenu Then Return New ToolStripMenuItem()
             Dim combo As New ToolStripComboBox()
             combo.DropDownStyle = ComboBoxStyle.DropDownList
             combo.Width = ComboWidth
@@ -312,6 +317,18 @@ Namespace DevComponents.DotNetBar
 
         Protected Overrides Sub UpdateView(ByVal view As ToolStripItem)
             MyBase.UpdateView(view)
+            Dim menu As ToolStripMenuItem = TryCast(view, ToolStripMenuItem)
+            If menu IsNot Nothing Then
+                menu.Text = Caption
+                menu.DropDownItems.Clear()
+                For i As Integer = 0 To Items.Count - 1
+                    Dim index As Integer = i
+                    Dim entry As New ToolStripMenuItem(Items(i).ToString()) With {.Checked = i = m_SelectedIndex}
+                    AddHandler entry.Click, Sub() SelectedIndex = index
+                    menu.DropDownItems.Add(entry)
+                Next
+                Return
+            End If
             Dim combo As ToolStripComboBox = CType(view, ToolStripComboBox)
             m_Updating = True
             Try

@@ -34,10 +34,10 @@ Public Class OptionsTests
             Assert.Equal(eOffice2007ColorScheme.Silver, form.RibbonControl1.Office2007ColorTable)
             Assert.False(form.CheckBoxItem6.Checked)
 
-            form.ComboBoxItem1.SelectedIndex = 4
+            ClickMenu(form, "Conversions", "Conversion Format", "FLV")
             Assert.Equal("4", settings.DefaultFormat)
 
-            ' Each Change entry asks for a folder, saves it and shows it.
+            ' Each Change or Locate entry asks for a folder, saves it and shows it.
             Dim asked As New List(Of String)
             settings.VideoFolder = "before"
             Gui.AnswerNextDialog("OK", Sub(dialog) asked.Add(dialog.Text))
@@ -50,7 +50,13 @@ Public Class OptionsTests
             form.ComboBoxItem2.SelectedIndex = 0
             Assert.NotEqual("before", settings.ConversionFolder)
             Assert.Equal(settings.ConversionFolder, form.ComboItem15.Text)
-            Assert.Equal(2, asked.Count)
+            settings.iTunesFolder = "before"
+            Gui.AnswerNextDialog("OK", Sub(dialog) asked.Add(dialog.Text))
+            ClickMenu(form, "iTunes", "iTunes ""Automatically Add to iTunes"" folder", "Locate")
+            Assert.Equal(1, form.ComboBoxItem5.SelectedIndex)
+            Assert.NotEqual("before", settings.iTunesFolder)
+            Assert.Equal(settings.iTunesFolder, form.ComboItem22.Text)
+            Assert.Equal({"Browse For Folder", "Browse For Folder", "Browse For Folder"}, asked)
         End Sub)
         Dim saved = {settings.AutoConversion, settings.Color, settings.DefaultFormat, settings.ConversionFolder, settings.iTunesUpdate}
         settings.Reload()
