@@ -22,6 +22,7 @@ Public Class StartTests
                     Assert.Equal(DevComponents.DotNetBar.Rendering.eOffice2007ColorScheme.Black, form.RibbonControl1.Office2007ColorTable)
                     Assert.Equal(3, form.ComboBoxItem1.SelectedIndex)
                     Assert.True(form.CheckBoxItem1.Checked)
+                    Assert.Equal(9999, My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Internet Explorer\Main\FeatureControl\FEATURE_BROWSER_EMULATION", "Video Download Converter.exe", Nothing))
 
                     Dim running As ProxySettings = ProxySettings.GetCurrent()
                     Assert.Equal("127.0.0.1:10101", running.proxyServer)
