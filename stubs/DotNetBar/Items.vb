@@ -70,11 +70,12 @@ Namespace DevComponents.DotNetBar
             Set(ByVal value As String)
                 m_Text = If(value, "")
                 UpdateViews()
-                OnTextChanged()
+                OnChanged()
             End Set
         End Property
 
-        Protected Overridable Sub OnTextChanged()
+        ''' <summary>Called after Text or Visible changes, for owners that show the item themselves.</summary>
+        Protected Overridable Sub OnChanged()
         End Sub
 
         Public Property Visible As Boolean
@@ -84,6 +85,7 @@ Namespace DevComponents.DotNetBar
             Set(ByVal value As Boolean)
                 m_Visible = value
                 UpdateViews()
+                OnChanged()
             End Set
         End Property
 
@@ -425,7 +427,7 @@ Namespace DevComponents.DotNetBar
         Protected Overrides Sub UpdateView(ByVal view As ToolStripItem)
         End Sub
 
-        Protected Overrides Sub OnTextChanged()
+        Protected Overrides Sub OnChanged()
             Dim bar As Bar = If(ParentCollection Is Nothing, Nothing, TryCast(ParentCollection.Owner, Bar))
             If bar IsNot Nothing AndAlso bar.AutoSyncBarCaption Then bar.Text = Text
         End Sub
@@ -446,7 +448,7 @@ Namespace DevComponents.DotNetBar
             Set(ByVal value As Boolean)
                 If value = m_Checked Then Return
                 m_Checked = value
-                If value Then OnTextChanged()
+                If value Then OnChanged()
             End Set
         End Property
 
@@ -457,11 +459,11 @@ Namespace DevComponents.DotNetBar
             Set(ByVal value As RibbonPanel)
                 m_Panel = value
                 If value IsNot Nothing Then value.TabItem = Me
-                OnTextChanged()
+                OnChanged()
             End Set
         End Property
 
-        Protected Overrides Sub OnTextChanged()
+        Protected Overrides Sub OnChanged()
             Dim ribbon As RibbonControl = If(m_Panel Is Nothing, Nothing, TryCast(m_Panel.Parent, RibbonControl))
             If ribbon Is Nothing Then Return
             If m_Checked Then ribbon.SelectPanel(m_Panel)
@@ -470,45 +472,22 @@ Namespace DevComponents.DotNetBar
     End Class
 
     ''' <summary>A tab of a TabControl; AttachedControl is the panel that it shows.</summary>
-    <ToolboxItem(False)>
     Public Class TabItem
-        Inherits Component
+        Inherits BaseItem
 
-        Private m_Text As String = ""
-        Private m_Visible As Boolean = True
         Friend Owner As TabControl
 
         Public Event MouseDown As MouseEventHandler
-
-        Public Sub New()
-        End Sub
 
         Public Sub New(ByVal container As IContainer)
             container.Add(Me)
         End Sub
 
-        Public Property Name As String = ""
         Public Property AttachedControl As Control
 
-        Public Property Text As String
-            Get
-                Return m_Text
-            End Get
-            Set(ByVal value As String)
-                m_Text = value
-                If Owner IsNot Nothing Then Owner.RefreshTabs()
-            End Set
-        End Property
-
-        Public Property Visible As Boolean
-            Get
-                Return m_Visible
-            End Get
-            Set(ByVal value As Boolean)
-                m_Visible = value
-                If Owner IsNot Nothing Then Owner.RefreshTabs()
-            End Set
-        End Property
+        Protected Overrides Sub OnChanged()
+            If Owner IsNot Nothing Then Owner.RefreshTabs()
+        End Sub
 
         Friend Sub RaiseMouseDown(ByVal e As MouseEventArgs)
             RaiseEvent MouseDown(Me, e)
