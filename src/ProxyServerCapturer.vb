@@ -484,7 +484,8 @@ Public Class ProxySettings
 		OptionList.pOptions = ptr
 
 		p = System.Runtime.InteropServices.Marshal.AllocHGlobal(nSize)
-		System.Runtime.InteropServices.Marshal.StructureToPtr(OptionList, p, True)
+		' The block is new, so there is no old structure in it to free first.
+		System.Runtime.InteropServices.Marshal.StructureToPtr(OptionList, p, False)
 
 		' 75 is INTERNET_OPTION_PER_CONNECTION_OPTION.
 		Dim bReturn As Boolean = InternetSetOption(hInternet, 75, p, nSize)
