@@ -13,15 +13,14 @@ Public Class CaptureTests
             server.Serve("/notes.txt", "application/octet-stream", page)
             MainWindow.Use(Sub(form)
                 Dim bodies As New List(Of Byte())
-                Dim browser As New Threading.Thread(Sub()
-                                                         Using client As New TcpClient("127.0.0.1", 10101)
-                                                             For Each path In {"/page.html", "/clip.flv", "/movie.mp4", "/notes.txt"}
-                                                                 bodies.Add(Http.Exchange(client.GetStream(), server.Url(path)))
-                                                             Next
-                                                         End Using
-                                                     End Sub)
-                browser.Start()
-                Gui.WaitFor(Function() Not browser.IsAlive)
+                Dim browsed = Gui.InBackground(Sub()
+                                                   Using client As New TcpClient("127.0.0.1", 10101)
+                                                       For Each path In {"/page.html", "/clip.flv", "/movie.mp4", "/notes.txt"}
+                                                           bodies.Add(Http.Exchange(client.GetStream(), server.Url(path)))
+                                                       Next
+                                                   End Using
+                                               End Sub)
+                Gui.WaitFor(browsed)
                 Assert.Equal(page, bodies(0))
                 Assert.Equal(clip, bodies(1))
                 Assert.Equal(movie, bodies(2))
@@ -37,14 +36,13 @@ Public Class CaptureTests
     Public Sub TunnelsConnectBothWaysAndLeavesNoClientBehind()
         Dim echo As New TcpListener(Net.IPAddress.Loopback, 18766)
         echo.Start()
-        Dim echoThread As New Threading.Thread(Sub()
-                                                   Using peer = echo.AcceptTcpClient()
-                                                       Dim buffer(255) As Byte
-                                                       Dim n = peer.GetStream().Read(buffer, 0, buffer.Length)
-                                                       peer.GetStream().Write(buffer, 0, n)
-                                                   End Using
-                                               End Sub)
-        echoThread.Start()
+        Gui.InBackground(Sub()
+                             Using peer = echo.AcceptTcpClient()
+                                 Dim buffer(255) As Byte
+                                 Dim n = peer.GetStream().Read(buffer, 0, buffer.Length)
+                                 peer.GetStream().Write(buffer, 0, n)
+                             End Using
+                         End Sub)
         Dim capturer As New ProxyServerCapturer()
         Gui.Run(AddressOf capturer.Start)
         Try

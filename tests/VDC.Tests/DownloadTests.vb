@@ -13,9 +13,8 @@ Public Class DownloadTests
         End While
         lastDetected = Now
         Dim count = form.ButtonX1.SubItems.Count
-        Dim fetch As New Threading.Thread(Sub() Http.ProxyGet(url))
-        fetch.Start()
-        Gui.WaitFor(Function() form.ButtonX1.SubItems.Count = count + 1)
+        Dim fetched = Gui.InBackground(Sub() Http.ProxyGet(url))
+        Gui.WaitFor(Function() fetched() AndAlso form.ButtonX1.SubItems.Count = count + 1)
     End Sub
 
     ''' <summary>On the UI thread: clicks the entry and answers the folder dialog with OK.</summary>

@@ -41,6 +41,27 @@ Public Module Gui
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
+    ''' <summary>
+    ''' Runs the action on a thread of its own. The function returned tells whether it has ended,
+    ''' and throws what it threw, so that a failure there fails the test instead of the runner.
+    ''' </summary>
+    Public Function InBackground(ByVal action As Action) As Func(Of Boolean)
+        Dim failure As Exception = Nothing
+        Dim worker As New Thread(Sub()
+                                     Try
+                                         action()
+                                     Catch ex As Exception
+                                         failure = ex
+                                     End Try
+                                 End Sub) With {.IsBackground = True}
+        worker.Start()
+        Return Function()
+                   If worker.IsAlive Then Return False
+                   If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+                   Return True
+               End Function
+    End Function
+
     ''' <summary>On the UI thread: handles messages until the condition holds, or fails after the time.</summary>
     Public Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 20)
         Dim deadline As Date = Now.AddSeconds(seconds)

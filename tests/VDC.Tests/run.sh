@@ -16,7 +16,11 @@ export MONO_IOMAP=all HOME="$(mktemp -d)"
 status=0
 xvfb-run -a -s "-screen 0 1280x900x24" mono --debug "$out/host/Video Download Converter.exe" \
     "$out/VDC.Tests.dll" -noshadow "$@" | tee "$HOME/xunit.log" || status=$?
-summary=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' "$HOME/xunit.log" | tail -1)
+summary=$(grep -oE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' "$HOME/xunit.log" | tail -1 || true)
+if [ -z "$summary" ]; then
+    echo "0 passed, 1 failed (the runner ended without a summary)"
+    exit 1
+fi
 read -r total errors failed skipped <<<"$(echo "$summary" | grep -oE '[0-9]+' | tr '\n' ' ')"
 echo "$((total - errors - failed - skipped)) passed, $((failed + errors)) failed, $skipped skipped"
 exit $status
