@@ -25,7 +25,7 @@ Public Class CaptureTests
                 Assert.Equal(clip, bodies(1))
                 Assert.Equal(movie, bodies(2))
                 Gui.WaitFor(Function() form.ButtonX1.SubItems.Count = 2)
-                Assert.EndsWith("_127.0.0.1:18765.flv  292 KBytes", form.ButtonX1.SubItems(0).Text)
+                Assert.EndsWith("_127.0.0.1:" & server.Port & ".flv  292 KBytes", form.ButtonX1.SubItems(0).Text)
                 Assert.EndsWith(".mp4  4.8 KBytes", form.ButtonX1.SubItems(1).Text)
                 Assert.True(form.ButtonX1.Visible)
             End Sub)

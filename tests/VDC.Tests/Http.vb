@@ -56,9 +56,12 @@ Public Class WebServer
     Public ReadOnly Port As Integer
     Public ReadOnly Requests As New List(Of String)
 
-    Public Sub New(Optional ByVal port As Integer = 18765)
-        Me.Port = port
-        m_Listener.Prefixes.Add("http://127.0.0.1:" & port & "/")
+    Private Shared lastPort As Integer = 18764
+
+    ''' <summary>Each server takes a port of its own: Mono's listener may hold a closed one for a while.</summary>
+    Public Sub New()
+        Port = Threading.Interlocked.Increment(lastPort)
+        m_Listener.Prefixes.Add("http://127.0.0.1:" & Port & "/")
         m_Listener.Start()
         m_Listener.BeginGetContext(AddressOf OnRequest, Nothing)
     End Sub
