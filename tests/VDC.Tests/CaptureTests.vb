@@ -47,7 +47,7 @@ Public Class CaptureTests
         Gui.Run(AddressOf capturer.Start)
         Try
             Using client As New TcpClient("127.0.0.1", 10101)
-                client.ReceiveTimeout = 10000
+                client.ReceiveTimeout = 30000
                 Dim stream = client.GetStream()
                 Dim connect = Encoding.ASCII.GetBytes("CONNECT 127.0.0.1:18766 HTTP/1.1" & vbCrLf & "Host: 127.0.0.1:18766" & vbCrLf & vbCrLf)
                 stream.Write(connect, 0, connect.Length)

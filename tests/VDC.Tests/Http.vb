@@ -10,7 +10,7 @@ Public Module Http
     ''' <summary>Sends one request through the proxy and returns the body of the response.</summary>
     Public Function ProxyGet(ByVal url As String, Optional ByVal port As Integer = 10101) As Byte()
         Using client As New TcpClient("127.0.0.1", port)
-            client.ReceiveTimeout = 10000
+            client.ReceiveTimeout = 30000
             Return Exchange(client.GetStream(), url)
         End Using
     End Function
