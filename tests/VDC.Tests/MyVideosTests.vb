@@ -14,14 +14,14 @@ Public Class MyVideosTests
 
     <Fact>
     Public Sub PlayAndConvertWorkOnTheListedFiles()
-        Dim name As String = "sample_" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim name As String = "2026_" & Guid.NewGuid().ToString("N").Substring(0, 6)
         MainWindow.Use(Sub(form)
             File.WriteAllBytes(MainWindow.Documents & "Downloads/" & name & ".flv", ConversionTests.SampleVideo)
             ClickTab(form.TabControl1, "Downloads")
             form.ListBox1.SelectedItem = name & ".flv"
             Assert.True(form.ButtonItem1.Enabled)
             form.ButtonItem1.RaiseClick()
-            Gui.WaitFor(Function() File.Exists(PlayerLog()) AndAlso File.ReadAllText(PlayerLog()).Contains(name & ".flv /play"))
+            Gui.WaitFor(Function() File.Exists(PlayerLog()) AndAlso File.ReadAllText(PlayerLog()).Contains(VDC.My.MySettings.Default.VideoFolder & "\" & name & ".flv /play"))
 
             form.ComboBoxItem1.SelectedIndex = 2
             form.ButtonItem6.RaiseClick()
@@ -33,7 +33,7 @@ Public Class MyVideosTests
             ClickTab(form.TabControl1, "Conversions")
             form.ListBox2.SelectedItem = name & ".mp4"
             form.ButtonItem7.RaiseClick()
-            Gui.WaitFor(Function() File.ReadAllText(PlayerLog()).Contains(name & ".mp4 /play"))
+            Gui.WaitFor(Function() File.ReadAllText(PlayerLog()).Contains(VDC.My.MySettings.Default.ConversionFolder & "\" & name & ".mp4 /play"))
         End Sub)
     End Sub
 End Class
