@@ -146,9 +146,9 @@ Public Class ConverterForm
             'Check to see if file with similar name already exists, (has space in current name), if so delete it, and replace it with the new converted file.
             If My.Computer.FileSystem.FileExists(videoFolder & "\" & newName) Then
                 My.Computer.FileSystem.DeleteFile(videoFolder & "\" & newName)
-                My.Computer.FileSystem.RenameFile(fileNameWithExtension, newName)
+                My.Computer.FileSystem.RenameFile(videoFolder & "\" & fileNameWithExtension, newName)
             Else
-                My.Computer.FileSystem.RenameFile(fileNameWithExtension, newName)
+                My.Computer.FileSystem.RenameFile(videoFolder & "\" & fileNameWithExtension, newName)
             End If
         End If
 

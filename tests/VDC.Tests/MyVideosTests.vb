@@ -14,7 +14,7 @@ Public Class MyVideosTests
 
     <Fact>
     Public Sub PlayAndConvertWorkOnTheListedFiles()
-        Dim name As String = "2026_" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim name As String = "2026 clip_" & Guid.NewGuid().ToString("N").Substring(0, 6)
         MainWindow.Use(Sub(form)
             File.WriteAllBytes(MainWindow.Documents & "Downloads/" & name & ".flv", ConversionTests.SampleVideo)
             ClickTab(form.TabControl1, "Downloads")
