@@ -126,11 +126,13 @@ Public Class CapturerBase
             End SyncLock
             If (0 < count) Then
                 ' The direct request is tried with no redirects allowed. Only a ProtocolError
-                ' falls back to the redirect request, which may follow one redirect. Any other
-                ' result ends the item.
+                ' falls back to the redirect request, which may follow one redirect; with no
+                ' redirect request the item is abandoned (-1). Any other result ends the item.
                 If (WebExceptionStatus.ProtocolError = DownloadVideo(nextVid.directRequest, nextVid.fileName, 0)) Then
                     If (nextVid.redirectRequest.IsSet) Then
                         DownloadVideo(nextVid.redirectRequest, nextVid.fileName, 1)
+                    Else
+                        cmdThread.ReportProgress(-1)
                     End If
                 End If
 

@@ -82,6 +82,29 @@ Public Class DownloadTests
     End Sub
 
     <Fact>
+    Public Sub AVideoThatAnswers404LosesItsRowAndTheNextOneIsDownloadedUnderItsOwnName()
+        Dim clip = RandomBytes(3000)
+        Using server As New WebServer()
+            server.Serve("/gone.flv", "video/x-flv", RandomBytes(2000))
+            server.Serve("/clip.flv", "video/x-flv", clip)
+            MainWindow.Use(Sub(form)
+                form.CheckBoxItem2.Checked = False
+                Detect(form, server.Url("/gone.flv"))
+                Detect(form, server.Url("/clip.flv"))
+                Dim goneName As String = form.ButtonX1.SubItems(0).Text.Split(" "c)(0)
+                Dim clipName As String = form.ButtonX1.SubItems(1).Text.Split(" "c)(0)
+                server.Serve("/gone.flv", "text/plain", New Byte() {}, 404)
+                Queue(form, 0)
+                Queue(form, 0)
+                Gui.WaitFor(Function() form.ListViewEx1.Items.Count = 0)
+                Assert.False(File.Exists(MainWindow.Documents & "Downloads/" & goneName))
+                Assert.Equal(clip, File.ReadAllBytes(MainWindow.Documents & "Downloads/" & clipName))
+                Assert.Equal("Current Downloads (0)", form.Bar4.Text)
+            End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheProgramQuitsWhenTheQueueEmptiesWithExitAfterDownloadsOn()
         Using server As New WebServer()
             server.Serve("/clip.flv", "video/x-flv", RandomBytes(1000))
