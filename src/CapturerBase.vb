@@ -78,11 +78,10 @@ Public Class CapturerBase
     Public Event NewVideoEvent As NewVideoDelegate
 
     ''' <summary>
-    ''' hh is the 12-hour clock, so a morning and an evening capture at the same clock time get the
-    ''' same name prefix.
+    ''' HH is the 24-hour clock, so a morning and an evening capture get different names.
     ''' </summary>
     Protected Function MakeVideoName(ByVal host As String) As String
-        Return Format(Now, "yyyyMMdd_hh.mm.ss_") & host
+        Return Format(Now, "yyyyMMdd_HH.mm.ss_") & host
     End Function
 
     Private Sub ParseHTTPRequestStatus(ByVal line As String, ByRef method As String, ByRef uri As String, ByRef protocol As String)
@@ -112,11 +111,12 @@ Public Class CapturerBase
     ''' Runs until Break cancels it. The head item is only peeked and stays queued for the whole
     ''' download, so a non-empty cmdList means a download is in progress.
     ''' EnqueueVideoDownloadByIndex relies on that, so the dequeue must stay after the download.
+    ''' Each worker reads its own flag, so one replaced by a later Start still stops.
     ''' </summary>
     Private Sub CmdThread_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles cmdThread.DoWork
         Dim nextVid As VideoItem
         Dim count As Int32
-        While (Not Me.cmdThread.CancellationPending)
+        While (Not CType(sender, ComponentModel.BackgroundWorker).CancellationPending)
             count = 0
             SyncLock (cmdList)
                 If (cmdList.Count > 0) Then
@@ -224,7 +224,11 @@ Public Class CapturerBase
                 request.headerFields.TryGetValue("Referer", web.Referer)
                 request.headerFields.TryGetValue("User-Agent", web.UserAgent)
                 If (request.headerFields.ContainsKey("Connection") = True) Then
-                    request.headerFields.TryGetValue("Connection", web.Connection)
+                    ' Keep-alive and close are refused here, like the restricted headers above.
+                    Try
+                        request.headerFields.TryGetValue("Connection", web.Connection)
+                    Catch ex
+                    End Try
                 End If
                 request.headerFields.TryGetValue("Expect", web.Expect)
 
@@ -232,8 +236,9 @@ Public Class CapturerBase
                 strKeepAlive = Nothing
                 request.headerFields.TryGetValue("If-Modified-Since", strIfModifiedSince)
                 request.headerFields.TryGetValue("Keep-Alive", strKeepAlive)
-                If (Not strKeepAlive Is Nothing) Then
-                    ' The Keep-Alive value must parse as a Boolean, such as "true" or "false".
+                If (Not strKeepAlive Is Nothing) AndAlso Boolean.TryParse(strKeepAlive, valueCreated) Then
+                    ' Only a Boolean value, such as "true" or "false", sets KeepAlive. A number of
+                    ' seconds, as browsers send, leaves the default.
                     addedValue = converter.ConvertFromString(strKeepAlive)
                     If Not addedValue Is Nothing Then
                         valueCreated = CType(addedValue, Boolean)
@@ -268,7 +273,7 @@ Public Class CapturerBase
                     buffer = New Byte(bufferSize) {}
                     bytesRead = responseBinaryReader.Read(buffer, 0, bytesBuffer)
                     totalBytes = webresponse.ContentLength
-                    bytesTransfered = 0
+                    bytesTransfered = bytesRead
                     lastPercentage = 0
                     ' With no known length the loop reports no percentages. 1 then 0 is reported
                     ' once up front instead.
@@ -303,6 +308,7 @@ Public Class CapturerBase
                     finished = WebExceptionStatus.Success
                 Catch webEx As System.Net.WebException
                     finished = webEx.Status
+                    If Not webEx.Response Is Nothing Then webEx.Response.Close()
                     ' A ProtocolError on the first attempt (no redirects allowed) gets no dialog,
                     ' so the caller can quietly try the redirect request.
                     If Not ((finished = WebExceptionStatus.ProtocolError) And (allowedRedirectCount = 0)) Then
@@ -319,8 +325,13 @@ Public Class CapturerBase
                                                "Otherwise this download will be deleted.", "Downloading Error", _
                                       MessageBoxButtons.YesNo))
                 End Try
-                ' The writer and file are closed on any error, before the retry or deletion below.
+                ' The response, writer and file are closed on any error, before the retry or
+                ' deletion below.
                 If (userChoice <> -1) Then
+                    If Not webresponse Is Nothing Then
+                        webresponse.Close()
+                        webresponse = Nothing
+                    End If
                     If Not responseBinaryWriter Is Nothing Then
                         responseBinaryWriter.Close()
                         responseBinaryWriter = Nothing

@@ -187,7 +187,7 @@ Public Class Log
             If Not request Is Nothing Then
                 If request.IsValid AndAlso Not request.MethodString Is Nothing AndAlso Not request.RequestedPath Is Nothing AndAlso Not request.HttpVersion Is Nothing Then
                     'Request is valid, rebuild request
-                    Me.TextRequest.Text = Me.TextRequest.Text & request.MethodString & " " & request.RequestedPath.ToString & request.HttpVersion & vbCrLf
+                    Me.TextRequest.Text = Me.TextRequest.Text & request.MethodString & " " & request.RequestedPath.ToString & " " & request.HttpVersion & vbCrLf
                     Dim field As KeyValuePair(Of String, String)
                     For Each field In request.HeaderFields
                         Me.TextRequest.Text = Me.TextRequest.Text & field.Key & ": " & field.Value & vbCrLf

@@ -58,6 +58,8 @@ Public NotInheritable Class ProxyServerCapturer
 			m_OldProxySettings.SetCurrent()
 			m_HttpListener.Dispose()
 			m_HttpListener = Nothing
+			' Stops the download worker that MyBase.Start began.
+			MyBase.Break()
 		End If
 	End Sub
 
@@ -354,7 +356,8 @@ Public Class ProxySettings
 		ByRef dwBufferLength As Integer) As Boolean
 
 	''' <summary>
-	''' A 4-byte option code followed by a value union at offset 4.
+	''' A 4-byte option code followed by a value union at offset 4. Native code lays the union out
+	''' at the pointer size, 4 or 8, so GetBytes writes it there.
 	''' </summary>
 	<System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Explicit, Size:=12)> _
 	Public Structure INTERNET_PER_CONN_OPTION
@@ -368,19 +371,20 @@ Public Class ProxySettings
 		Public ftValue As IntPtr
 
 		''' <summary>
-		''' Flags are written as a 32-bit number, string pointers whole as 64 bits.
+		''' Flags are written as a 32-bit number, string pointers whole as 64 bits, after the option
+		''' code padded to the pointer size; the 8-byte union makes the record IntPtr.Size + 8 bytes.
 		''' </summary>
 		Public Function GetBytes() As Byte()
-			Dim buf(12) As Byte
+			Dim buf(IntPtr.Size + 7) As Byte
 
 			BitConverter.GetBytes(dwOption).CopyTo(buf, 0)
 			Select Case dwOption
 				Case ProxySettings.InetOptions.INTERNET_PER_CONN_PROXY_BYPASS
-					BitConverter.GetBytes(pszValue.ToInt64).CopyTo(buf, 4)
+					BitConverter.GetBytes(pszValue.ToInt64).CopyTo(buf, IntPtr.Size)
 				Case ProxySettings.InetOptions.INTERNET_PER_CONN_PROXY_SERVER
-					BitConverter.GetBytes(pszValue.ToInt64).CopyTo(buf, 4)
+					BitConverter.GetBytes(pszValue.ToInt64).CopyTo(buf, IntPtr.Size)
 				Case ProxySettings.InetOptions.INTERNET_PER_CONN_FLAGS
-					BitConverter.GetBytes(dwValue).CopyTo(buf, 4)
+					BitConverter.GetBytes(dwValue).CopyTo(buf, IntPtr.Size)
 			End Select
 
 			Return buf
@@ -390,9 +394,9 @@ Public Class ProxySettings
 			dwOption = System.Runtime.InteropServices.Marshal.ReadInt32(ptr)
 			Select Case dwOption
 				Case ProxySettings.InetOptions.INTERNET_PER_CONN_FLAGS
-					dwValue = System.Runtime.InteropServices.Marshal.ReadInt32(ptr, 4)
+					dwValue = System.Runtime.InteropServices.Marshal.ReadInt32(ptr, IntPtr.Size)
 				Case ProxySettings.InetOptions.INTERNET_PER_CONN_PROXY_BYPASS, ProxySettings.InetOptions.INTERNET_PER_CONN_PROXY_SERVER
-					pszValue = System.Runtime.InteropServices.Marshal.ReadIntPtr(ptr, 4)
+					pszValue = System.Runtime.InteropServices.Marshal.ReadIntPtr(ptr, IntPtr.Size)
 			End Select
 		End Sub
 	End Structure
@@ -456,7 +460,7 @@ Public Class ProxySettings
 		Dim OptionList As New INTERNET_PER_CONN_OPTION_LIST
 		Dim nSize As Int32 = System.Runtime.InteropServices.Marshal.SizeOf(OptionList)
 		Dim Options(3) As INTERNET_PER_CONN_OPTION
-		Dim tsize As Int32 = System.Runtime.InteropServices.Marshal.SizeOf(Options(0))
+		Dim tsize As Int32 = Options(0).GetBytes.Length
 
 		Options(0).dwOption = ProxySettings.InetOptions.INTERNET_PER_CONN_FLAGS
 		Options(0).dwValue = dwAccessType
@@ -487,8 +491,9 @@ Public Class ProxySettings
 		' The block is new, so there is no old structure in it to free first.
 		System.Runtime.InteropServices.Marshal.StructureToPtr(OptionList, p, False)
 
-		' 75 is INTERNET_OPTION_PER_CONNECTION_OPTION.
-		Dim bReturn As Boolean = InternetSetOption(hInternet, 75, p, nSize)
+		' 75 is INTERNET_OPTION_PER_CONNECTION_OPTION. A null handle sets the system's settings; a
+		' session handle would change only that session.
+		Dim bReturn As Boolean = InternetSetOption(IntPtr.Zero, 75, p, nSize)
 
 		' Each block is released with the free that matches its allocator: HGlobal for the
 		' list and strings, CoTaskMem for the option array.

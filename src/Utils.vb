@@ -33,12 +33,13 @@ Module Utils
 
         portNumber = Integer.MinValue
         hostName = ""
-        ' "example.com:8080" gives host example.com and port 8080. "example.com" gives the default
-        ' http port 80. Nothing throws here.
-        Dim c As Integer = hostAsString.IndexOf(":")
-        If c > 0 Then
+        ' "example.com:8080" gives host example.com and port 8080. "example.com", or a port that is
+        ' not a number, gives the default http port 80. The port follows the last colon outside
+        ' the brackets of an IPv6 address such as "[::1]:8080". Nothing throws here.
+        Dim c As Integer = hostAsString.LastIndexOf(":")
+        If c > 0 AndAlso c > hostAsString.LastIndexOf("]") Then
             hostName = hostAsString.Substring(0, c)
-            Integer.TryParse(hostAsString.Substring(c + 1), portNumber)
+            If Not Integer.TryParse(hostAsString.Substring(c + 1), portNumber) Then portNumber = Integer.MinValue
         Else
             hostName = hostAsString
         End If

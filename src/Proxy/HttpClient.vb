@@ -271,7 +271,9 @@ Namespace Proxy
 				If state.id <> m_ActiveStateId Then
 					Return
 				End If
-				If state.request.Method = HttpRequestStatus.RequestMethod.ConnectMethod Then
+				' With an upstream proxy the CONNECT itself goes to it below, and its answer reaches the
+				' browser through the relay that OnRequestSent starts.
+				If state.request.Method = HttpRequestStatus.RequestMethod.ConnectMethod AndAlso m_Proxy Is Nothing Then
 					' For an HTTP/1.1 request this gives "HTTP/1.1 200 Connection established", a
 					' Proxy-Agent line, then the empty line that ends the headers.
 					Dim statusLine As [String] = state.request.HttpVersion & " 200 Connection established" & vbCr & vbLf & "Proxy-Agent: " & Application.ProductName & " Proxy Server" & vbCr & vbLf & vbCr & vbLf
@@ -326,6 +328,9 @@ Namespace Proxy
 					' send covers bytes 600 to 999.
 					If state.requestBytesSent < r.Length Then
 						destSocket.BeginSend(r, state.requestBytesSent, r.Length - state.requestBytesSent, SocketFlags.None, New AsyncCallback(AddressOf OnRequestSent), state)
+					ElseIf state.request.Method = HttpRequestStatus.RequestMethod.ConnectMethod Then
+						' A CONNECT sent on to the upstream proxy is a tunnel from here on.
+						StartRelay(state)
 					Else
 						' The response is read only after the whole request has gone out.
 						destSocket.BeginReceive(state.remoteBuffer, 0, state.remoteBuffer.Length, SocketFlags.None, New AsyncCallback(AddressOf OnReceiveResponse), state)

@@ -40,8 +40,9 @@ Public MustInherit Class Listener
 			m_Socket.Listen(50)
 			m_Socket.BeginAccept(AddressOf OnAccept, m_Socket)
 		Catch ex As Exception
-			' The socket is cleared so that Restart does nothing, and the error is rethrown to the
-			' caller.
+			' The socket is closed and cleared so that Restart does nothing, and the error is
+			' rethrown to the caller.
+			If Not m_Socket Is Nothing Then m_Socket.Close()
 			m_Socket = Nothing
 			Throw
 		End Try

@@ -1,8 +1,9 @@
 /*
  * Stand-in for wininet.dll, Windows' internet settings, which can't be had here. It keeps in
- * memory the proxy settings that InternetSetOption writes (INTERNET_OPTION_PER_CONNECTION_OPTION)
- * and answers InternetQueryOption (INTERNET_OPTION_PROXY) with them. It starts as a direct
- * connection with no proxy. Mono finds it as libwininet.so beside the executable.
+ * memory the system's proxy settings that InternetSetOption writes with a null handle
+ * (INTERNET_OPTION_PER_CONNECTION_OPTION) and answers InternetQueryOption (INTERNET_OPTION_PROXY)
+ * with them; settings given for a session handle stay with that session, which keeps none. It
+ * starts as a direct connection with no proxy. Mono finds it as libwininet.so beside the executable.
  */
 #include <stdlib.h>
 #include <string.h>
@@ -20,15 +21,21 @@ typedef struct {
 } INTERNET_PROXY_INFO;
 
 typedef struct {
+    int dwOption;
+    union {
+        int dwValue;
+        const char *pszValue;
+        struct { unsigned int low, high; } ftValue;
+    } Value;
+} INTERNET_PER_CONN_OPTION;
+
+typedef struct {
     int dwSize;
     const char *pszConnection;
     int dwOptionCount;
     int dwOptionError;
-    const unsigned char *pOptions;
+    const INTERNET_PER_CONN_OPTION *pOptions;
 } INTERNET_PER_CONN_OPTION_LIST;
-
-/* Each option record is 12 bytes: the option code, then its value at offset 4. */
-#define OPTION_SIZE 12
 
 static int access_type = 1;
 static char *proxy_server = NULL;
@@ -52,21 +59,17 @@ int InternetCloseHandle(void *handle)
 
 int InternetSetOption(void *handle, int option, void *buffer, int length)
 {
-    if (option != INTERNET_OPTION_PER_CONNECTION_OPTION)
+    if (option != INTERNET_OPTION_PER_CONNECTION_OPTION || handle != NULL)
         return 1;
     const INTERNET_PER_CONN_OPTION_LIST *list = buffer;
     for (int i = 0; i < list->dwOptionCount; i++) {
-        const unsigned char *record = list->pOptions + i * OPTION_SIZE;
-        int code;
-        const char *text;
-        memcpy(&code, record, sizeof code);
-        memcpy(&text, record + 4, sizeof text);
-        if (code == INTERNET_PER_CONN_FLAGS)
-            memcpy(&access_type, record + 4, sizeof access_type);
-        else if (code == INTERNET_PER_CONN_PROXY_SERVER)
-            keep(&proxy_server, text);
-        else if (code == INTERNET_PER_CONN_PROXY_BYPASS)
-            keep(&proxy_bypass, text);
+        const INTERNET_PER_CONN_OPTION *record = &list->pOptions[i];
+        if (record->dwOption == INTERNET_PER_CONN_FLAGS)
+            access_type = record->Value.dwValue;
+        else if (record->dwOption == INTERNET_PER_CONN_PROXY_SERVER)
+            keep(&proxy_server, record->Value.pszValue);
+        else if (record->dwOption == INTERNET_PER_CONN_PROXY_BYPASS)
+            keep(&proxy_bypass, record->Value.pszValue);
     }
     return 1;
 }

@@ -34,36 +34,12 @@ Public Class CaptureTests
 
     <Fact>
     Public Sub TunnelsConnectBothWaysAndLeavesNoClientBehind()
-        Dim echo As New TcpListener(Net.IPAddress.Loopback, 18766)
-        echo.Start()
-        Gui.InBackground(Sub()
-                             Using peer = echo.AcceptTcpClient()
-                                 Dim buffer(255) As Byte
-                                 Dim n = peer.GetStream().Read(buffer, 0, buffer.Length)
-                                 peer.GetStream().Write(buffer, 0, n)
-                             End Using
-                         End Sub)
         Dim capturer As New ProxyServerCapturer()
         Gui.Run(AddressOf capturer.Start)
         Try
-            Using client As New TcpClient("127.0.0.1", 10101)
-                client.ReceiveTimeout = 30000
-                Dim stream = client.GetStream()
-                Dim connect = Encoding.ASCII.GetBytes("CONNECT 127.0.0.1:18766 HTTP/1.1" & vbCrLf & "Host: 127.0.0.1:18766" & vbCrLf & vbCrLf)
-                stream.Write(connect, 0, connect.Length)
-                Dim reply As New StringBuilder()
-                While Not reply.ToString().EndsWith(vbCrLf & vbCrLf)
-                    reply.Append(ChrW(stream.ReadByte()))
-                End While
-                Assert.StartsWith("HTTP/1.1 200 Connection established", reply.ToString())
-                stream.Write(Encoding.ASCII.GetBytes("ping"), 0, 4)
-                Dim echoed(3) As Byte
-                Dim read = 0
-                While read < 4
-                    read += stream.Read(echoed, read, 4 - read)
-                End While
-                Assert.Equal("ping", Encoding.ASCII.GetString(echoed))
-            End Using
+            Dim answer As String = Http.Tunnel()
+            Assert.StartsWith("HTTP/1.1 200 Connection established", answer)
+            Assert.EndsWith(vbCrLf & vbCrLf & "ping", answer)
             Dim listener = GetType(ProxyServerCapturer).GetField("m_HttpListener", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(capturer)
             Dim clients As ICollection = GetType(Proxy.Listener).GetField("m_Clients", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(listener)
             Dim deadline = Now.AddSeconds(10)
@@ -73,7 +49,23 @@ Public Class CaptureTests
             Assert.Equal(0, clients.Count)
         Finally
             Gui.Run(AddressOf capturer.Break)
-            echo.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AStartWhileCapturingStopsTheEarlierDownloadWorker()
+        Dim capturer As New ProxyServerCapturer()
+        Dim worker = GetType(CapturerBase).GetField("_cmdThread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Gui.Run(AddressOf capturer.Start)
+        Try
+            Dim first As ComponentModel.BackgroundWorker = worker.GetValue(capturer)
+            Gui.Run(Sub()
+                        capturer.Start()
+                        Gui.WaitFor(Function() Not first.IsBusy)
+                    End Sub)
+            Assert.True(CType(worker.GetValue(capturer), ComponentModel.BackgroundWorker).IsBusy)
+        Finally
+            Gui.Run(AddressOf capturer.Break)
         End Try
     End Sub
 
@@ -118,6 +110,8 @@ Public Class CaptureTests
             Try
                 Assert.Equal("upstream", Encoding.ASCII.GetString(Http.ProxyGet(server.Url("/page.html"))))
                 Assert.Equal(server.Url("/page.html"), relayed.Single())
+                ' A CONNECT goes on to the upstream proxy, which opens the tunnel and answers it.
+                Assert.EndsWith(vbCrLf & vbCrLf & "ping", Http.Tunnel())
             Finally
                 Gui.Run(AddressOf capturer.Break)
                 relay.Dispose()

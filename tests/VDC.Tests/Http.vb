@@ -17,7 +17,7 @@ Public Module Http
 
     ''' <summary>Sends one GET for the URL on an open connection and reads its response body.</summary>
     Public Function Exchange(ByVal stream As NetworkStream, ByVal url As String) As Byte()
-        Dim request As Byte() = Encoding.ASCII.GetBytes("GET " & url & " HTTP/1.1" & vbCrLf & "Host: " & New Uri(url).Authority & vbCrLf & "Accept: */*" & vbCrLf & vbCrLf)
+        Dim request As Byte() = Encoding.ASCII.GetBytes("GET " & url & " HTTP/1.1" & vbCrLf & "Host: " & New Uri(url).Authority & vbCrLf & "Accept: */*" & vbCrLf & "Keep-Alive: 300" & vbCrLf & "Connection: keep-alive" & vbCrLf & vbCrLf)
         stream.Write(request, 0, request.Length)
         Dim header As New StringBuilder()
         While Not header.ToString().EndsWith(vbCrLf & vbCrLf)
@@ -34,6 +34,48 @@ Public Module Http
             read += n
         End While
         Return body
+    End Function
+
+    ''' <summary>
+    ''' Opens a CONNECT tunnel through the proxy to an echo peer on this machine and sends "ping"
+    ''' through it. Returns the proxy's answer followed by what came back through the tunnel.
+    ''' </summary>
+    Public Function Tunnel() As String
+        Dim echo As New TcpListener(Net.IPAddress.Loopback, 0)
+        echo.Start()
+        Dim target As String = "127.0.0.1:" & CType(echo.LocalEndpoint, Net.IPEndPoint).Port
+        Gui.InBackground(Sub()
+                             Using peer = echo.AcceptTcpClient()
+                                 Dim buffer(255) As Byte
+                                 Dim n = peer.GetStream().Read(buffer, 0, buffer.Length)
+                                 peer.GetStream().Write(buffer, 0, n)
+                             End Using
+                         End Sub)
+        Try
+            Using client As New TcpClient("127.0.0.1", 10101)
+                client.ReceiveTimeout = 30000
+                Dim stream = client.GetStream()
+                Dim connect = Encoding.ASCII.GetBytes("CONNECT " & target & " HTTP/1.1" & vbCrLf & "Host: " & target & vbCrLf & vbCrLf)
+                stream.Write(connect, 0, connect.Length)
+                Dim reply As New StringBuilder()
+                While Not reply.ToString().EndsWith(vbCrLf & vbCrLf)
+                    Dim b As Integer = stream.ReadByte()
+                    If b < 0 Then Throw New IOException("connection closed before the tunnel opened")
+                    reply.Append(ChrW(b))
+                End While
+                stream.Write(Encoding.ASCII.GetBytes("ping"), 0, 4)
+                Dim echoed(3) As Byte
+                Dim read = 0
+                While read < 4
+                    Dim n As Integer = stream.Read(echoed, read, 4 - read)
+                    If n <= 0 Then Throw New IOException("connection closed in the tunnel")
+                    read += n
+                End While
+                Return reply.ToString() & Encoding.ASCII.GetString(echoed)
+            End Using
+        Finally
+            echo.Stop()
+        End Try
     End Function
 End Module
 
