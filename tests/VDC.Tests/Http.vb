@@ -19,21 +19,30 @@ Public Module Http
     Public Function Exchange(ByVal stream As NetworkStream, ByVal url As String) As Byte()
         Dim request As Byte() = Encoding.ASCII.GetBytes("GET " & url & " HTTP/1.1" & vbCrLf & "Host: " & New Uri(url).Authority & vbCrLf & "Accept: */*" & vbCrLf & "Keep-Alive: 300" & vbCrLf & "Connection: keep-alive" & vbCrLf & vbCrLf)
         stream.Write(request, 0, request.Length)
+        Dim length As Match = Regex.Match(ReadHeader(stream), "Content-Length:\s*(\d+)", RegexOptions.IgnoreCase)
+        Return ReadBytes(stream, CInt(length.Groups(1).Value))
+    End Function
+
+    ''' <summary>Reads up to and including the empty line that ends a header.</summary>
+    Private Function ReadHeader(ByVal stream As NetworkStream) As String
         Dim header As New StringBuilder()
         While Not header.ToString().EndsWith(vbCrLf & vbCrLf)
             Dim b As Integer = stream.ReadByte()
             If b < 0 Then Throw New IOException("connection closed in the header")
             header.Append(ChrW(b))
         End While
-        Dim length As Match = Regex.Match(header.ToString(), "Content-Length:\s*(\d+)", RegexOptions.IgnoreCase)
-        Dim body(CInt(length.Groups(1).Value) - 1) As Byte
+        Return header.ToString()
+    End Function
+
+    Private Function ReadBytes(ByVal stream As NetworkStream, ByVal count As Integer) As Byte()
+        Dim bytes(count - 1) As Byte
         Dim read As Integer = 0
-        While read < body.Length
-            Dim n As Integer = stream.Read(body, read, body.Length - read)
-            If n <= 0 Then Throw New IOException("connection closed in the body")
+        While read < count
+            Dim n As Integer = stream.Read(bytes, read, count - read)
+            If n <= 0 Then Throw New IOException("connection closed after " & read & " of " & count & " bytes")
             read += n
         End While
-        Return body
+        Return bytes
     End Function
 
     ''' <summary>
@@ -57,21 +66,9 @@ Public Module Http
                 Dim stream = client.GetStream()
                 Dim connect = Encoding.ASCII.GetBytes("CONNECT " & target & " HTTP/1.1" & vbCrLf & "Host: " & target & vbCrLf & vbCrLf)
                 stream.Write(connect, 0, connect.Length)
-                Dim reply As New StringBuilder()
-                While Not reply.ToString().EndsWith(vbCrLf & vbCrLf)
-                    Dim b As Integer = stream.ReadByte()
-                    If b < 0 Then Throw New IOException("connection closed before the tunnel opened")
-                    reply.Append(ChrW(b))
-                End While
+                Dim reply As String = ReadHeader(stream)
                 stream.Write(Encoding.ASCII.GetBytes("ping"), 0, 4)
-                Dim echoed(3) As Byte
-                Dim read = 0
-                While read < 4
-                    Dim n As Integer = stream.Read(echoed, read, 4 - read)
-                    If n <= 0 Then Throw New IOException("connection closed in the tunnel")
-                    read += n
-                End While
-                Return reply.ToString() & Encoding.ASCII.GetString(echoed)
+                Return reply & Encoding.ASCII.GetString(ReadBytes(stream, 4))
             End Using
         Finally
             echo.Stop()
