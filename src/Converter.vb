@@ -85,12 +85,12 @@ Public Class Converter
                     ' RenameFile takes only the new file name, not a path. The file stays in
                     ' BaseDir.
                     My.Computer.FileSystem.RenameFile(BaseDir & FirstName & fileExt, Label3.Text & fileExt)
-                    ' Example: MyClipConverting.mp4 becomes "My Clip MP4.mp4". A leftover file
-                    ' with that name makes this rename throw, and nothing catches it.
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.mp4", Label3.Text & " MP4" & ".mp4")
+                    ' Example: MyClipConverting.mp4 becomes "My Clip MP4.mp4" in BaseDir. An earlier
+                    ' result with that name is replaced.
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.mp4", BaseDir & Label3.Text & " MP4" & ".mp4", True)
 
                 Else
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.mp4", Label3.Text & " MP4" & ".mp4")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.mp4", BaseDir & Label3.Text & " MP4" & ".mp4", True)
                 End If
 
 
@@ -129,10 +129,10 @@ Public Class Converter
                 If Label3.Text.Contains(" ") Then
 
                     My.Computer.FileSystem.RenameFile(BaseDir & FirstName & fileExt, Label3.Text & fileExt)
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.mp4", Label3.Text & " MP4" & ".mp4")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.mp4", BaseDir & Label3.Text & " MP4" & ".mp4", True)
 
                 Else
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.mp4", Label3.Text & " MP4" & ".mp4")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.mp4", BaseDir & Label3.Text & " MP4" & ".mp4", True)
                 End If
                 MsgBox("Conversion Complete", MsgBoxStyle.OkOnly, "Conversion Status")
 
@@ -169,10 +169,10 @@ Public Class Converter
                 If Label3.Text.Contains(" ") Then
 
                     My.Computer.FileSystem.RenameFile(BaseDir & FirstName & fileExt, Label3.Text & fileExt)
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.mp4", Label3.Text & " MP4" & ".mp4")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.mp4", BaseDir & Label3.Text & " MP4" & ".mp4", True)
 
                 Else
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.mp4", Label3.Text & " MP4" & ".mp4")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.mp4", BaseDir & Label3.Text & " MP4" & ".mp4", True)
                 End If
                 MsgBox("Conversion Complete", MsgBoxStyle.OkOnly, "Conversion Status")
 
@@ -212,10 +212,10 @@ Public Class Converter
                 If Label3.Text.Contains(" ") Then
 
                     My.Computer.FileSystem.RenameFile(BaseDir & FirstName & fileExt, Label3.Text & fileExt)
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.wmv", Label3.Text & " WMV" & ".wmv")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.wmv", BaseDir & Label3.Text & " WMV" & ".wmv", True)
 
                 Else
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.wmv", Label3.Text & " WMV" & ".wmv")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.wmv", BaseDir & Label3.Text & " WMV" & ".wmv", True)
 
                 End If
                 MsgBox("Conversion Complete", MsgBoxStyle.OkOnly, "Conversion Status")
@@ -253,10 +253,10 @@ Public Class Converter
                 If Label3.Text.Contains(" ") Then
 
                     My.Computer.FileSystem.RenameFile(BaseDir & FirstName & fileExt, Label3.Text & fileExt)
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.3gp", Label3.Text & " 3GP" & ".3gp")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.3gp", BaseDir & Label3.Text & " 3GP" & ".3gp", True)
 
                 Else
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.3gp", Label3.Text & " 3GP" & ".3gp")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.3gp", BaseDir & Label3.Text & " 3GP" & ".3gp", True)
                 End If
 
                 MsgBox("Conversion Complete", MsgBoxStyle.OkOnly, "Conversion Status")
@@ -294,9 +294,9 @@ Public Class Converter
                 If Label3.Text.Contains(" ") Then
 
                     My.Computer.FileSystem.RenameFile(BaseDir & FirstName & fileExt, Label3.Text & fileExt)
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.avi", Label3.Text & " AVI" & ".avi")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.avi", BaseDir & Label3.Text & " AVI" & ".avi", True)
                 Else
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.avi", Label3.Text & " AVI" & ".avi")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.avi", BaseDir & Label3.Text & " AVI" & ".avi", True)
 
 
                 End If
@@ -336,10 +336,10 @@ Public Class Converter
                 If Label3.Text.Contains(" ") Then
 
                     My.Computer.FileSystem.RenameFile(BaseDir & FirstName & fileExt, Label3.Text & fileExt)
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.mp3", Label3.Text & " MP3" & ".mp3")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.mp3", BaseDir & Label3.Text & " MP3" & ".mp3", True)
 
                 Else
-                    My.Computer.FileSystem.RenameFile(BaseDir & FirstName & "Converting.mp3", Label3.Text & " MP3" & ".mp3")
+                    My.Computer.FileSystem.MoveFile(BaseDir & FirstName & "Converting.mp3", BaseDir & Label3.Text & " MP3" & ".mp3", True)
                 End If
                 MsgBox("Conversion Complete", MsgBoxStyle.OkOnly, "Conversion Status")
 
@@ -363,6 +363,18 @@ Public Class Converter
             Label3.Text = System.IO.Path.GetFileNameWithoutExtension(ar_ofd.FileName)
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' The encoder could not be started: polling stops, this form comes back in place of the
+    ''' progress form and the error is shown.
+    ''' </summary>
+    Private Sub EncoderNotStarted(ByVal ex As Exception)
+        Timer1.Stop()
+        Me.Show()
+        LoadingFiles.Close()
+        Form1.Label1.Text = "Ready"
+        MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Conversion Status")
     End Sub
 
     ''' <summary>
@@ -429,10 +441,10 @@ Public Class Converter
                     MyProc.CreateNoWindow = True
                     MyProc.WindowStyle = ProcessWindowStyle.Hidden
                     Try
-                        ' A failure to start is swallowed. The progress form stays open and Timer1
-                        ' keeps polling for an output that never appears.
+                        ' A failure to start ends the conversion at once, in EncoderNotStarted.
                         System.Diagnostics.Process.Start(MyProc)
                     Catch ex As Exception
+                        EncoderNotStarted(ex)
                     End Try
                 ElseIf ComboBox1.Text = "Iphone Video (MPEG-4 MP4)" Then
                     Dim FFMPEG As String
@@ -467,6 +479,7 @@ Public Class Converter
                     Try
                         System.Diagnostics.Process.Start(MyProc)
                     Catch ex As Exception
+                        EncoderNotStarted(ex)
                     End Try
                 ElseIf ComboBox1.Text = "PSP Video (H.264 MP4)" Then
                     Dim FFMPEG As String
@@ -500,6 +513,7 @@ Public Class Converter
                     Try
                         System.Diagnostics.Process.Start(MyProc)
                     Catch ex As Exception
+                        EncoderNotStarted(ex)
                     End Try
                 ElseIf ComboBox1.Text = "Windows Media Video (V.7 WMV)" Then
                     Dim FFMPEG As String
@@ -534,6 +548,7 @@ Public Class Converter
                     Try
                         System.Diagnostics.Process.Start(MyProc)
                     Catch ex As Exception
+                        EncoderNotStarted(ex)
                     End Try
                 ElseIf ComboBox1.Text = "Cell Phone (H.263 3GP)" Then
                     Dim FFMPEG As String
@@ -568,6 +583,7 @@ Public Class Converter
                     Try
                         System.Diagnostics.Process.Start(MyProc)
                     Catch ex As Exception
+                        EncoderNotStarted(ex)
                     End Try
                 ElseIf ComboBox1.Text = "XVid MPEG-4 Codec (AVI)" Then
                     Dim FFMPEG As String
@@ -602,6 +618,7 @@ Public Class Converter
                     Try
                         System.Diagnostics.Process.Start(MyProc)
                     Catch ex As Exception
+                        EncoderNotStarted(ex)
                     End Try
                 ElseIf ComboBox1.Text = "MPEG Audio Layer 3 (MP3)" Then
                     Dim FFMPEG As String
@@ -636,6 +653,7 @@ Public Class Converter
                     Try
                         System.Diagnostics.Process.Start(MyProc)
                     Catch ex As Exception
+                        EncoderNotStarted(ex)
                     End Try
                 End If
             End If

@@ -178,6 +178,7 @@ Public Class ConverterForm
             ' oldName plus actualExtension equals the space-free name given to the source above.
             ffmpeg.StartInfo.Arguments = "-i """ & oldName & actualExtension & """ -s 320x240 -qscale 1 -r 24 -b 500000 -ar 22050 -ab 64000 -ac 2 """ & finalname & "Converting.mov"""
             ffmpeg.Start()
+            ffmpeg.Dispose()
 
             ' Determine when the filesize has stopped growing meaning the conversion is complete.
             Me.Enabled = False
@@ -206,6 +207,7 @@ Public Class ConverterForm
             ffmpeg.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             ffmpeg.StartInfo.Arguments = "-i """ & oldName & actualExtension & """ -vcodec mpeg4 -qscale 1 -s 640x480 -r 29 -b 1500000 -ar 44100 -ab 128000 -ac 2 """ & finalname & "Converting.mp4"""
             ffmpeg.Start()
+            ffmpeg.Dispose()
 
             ' Determine when the filesize has stopped growing meaning the conversion is complete.
             Me.Enabled = False
@@ -232,6 +234,7 @@ Public Class ConverterForm
             ffmpeg.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             ffmpeg.StartInfo.Arguments = "-i """ & oldName & actualExtension & """ -vcodec mpeg4 -qscale 1 -s 640x480 -r 29 -b 1500000 -ar 44100 -ab 128000 -ac 2 """ & finalname & "Converting.mp4"""
             ffmpeg.Start()
+            ffmpeg.Dispose()
 
             ' Determine when the filesize has stopped growing meaning the conversion is complete.
             Me.Enabled = False
@@ -258,6 +261,7 @@ Public Class ConverterForm
             ffmpeg.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             ffmpeg.StartInfo.Arguments = "-i """ & oldName & actualExtension & """ -s 320x240 -qscale 1 -b 50000 -ar 22050 -ab 128000 -ac 2 """ & finalname & "Converting.m4v"""
             ffmpeg.Start()
+            ffmpeg.Dispose()
             Me.Enabled = False
             Timer1.Start()
             ProgressBar1.Visible = True
@@ -281,6 +285,7 @@ Public Class ConverterForm
             ffmpeg.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             ffmpeg.StartInfo.Arguments = "-i """ & oldName & actualExtension & """ -s 320x240 -qscale 1 -b 50000 -ar 44100 -ab 128000 -ac 2 """ & finalname & "Converting.flv"""
             ffmpeg.Start()
+            ffmpeg.Dispose()
 
             'Monitor progess, file conversion, and status of the converted video, when conversion is completed, rename file to remove the extra at the end.
             Me.Enabled = False
@@ -313,6 +318,7 @@ Public Class ConverterForm
                 ' Any ffmpeg process that reports not responding is killed, whoever started it.
                 p.Kill()
             End If
+            p.Dispose()
         Next
 
         'Determine folder information from the executable being run
@@ -347,6 +353,8 @@ Public Class ConverterForm
                 Using mySR
                     'File has been converted succesfully.
                     resultValue = 1
+                    ' Stopped before the box below, whose message loop would dispatch more ticks.
+                    Timer1.Stop()
                     'File has changed so conversion is complete
                     Me.Enabled = True
                     ProgressBar1.Style = ProgressBarStyle.Blocks
@@ -371,9 +379,10 @@ Public Class ConverterForm
             'Move file to converted and rename back to old name.
             If resultValue = 1 Then
                 Try
-                    ' A failed move is ignored, but the rename that follows then looks in the
+                    ' An output left in the conversion folder by an earlier run is overwritten. A
+                    ' failed move is ignored, but the rename that follows then looks in the
                     ' conversion folder and throws if the file is not there.
-                    My.Computer.FileSystem.MoveFile(vidFolder & "\" & finalname & "Converting.mov", convFolder & "/" & finalname & "Converting.mov")
+                    My.Computer.FileSystem.MoveFile(vidFolder & "\" & finalname & "Converting.mov", convFolder & "/" & finalname & "Converting.mov", True)
                 Catch ex As Exception
 
                 End Try
@@ -417,6 +426,7 @@ Public Class ConverterForm
                 Using mySR
                     'File has converted succesfully
                     resultValue = 1
+                    Timer1.Stop()
                     'File has changed so conversion is complete
                     Me.Enabled = True
                     ProgressBar1.Style = ProgressBarStyle.Blocks
@@ -438,7 +448,7 @@ Public Class ConverterForm
             'Move file to converted and rename back to old name.
             If resultValue = 1 Then
                 Try
-                    My.Computer.FileSystem.MoveFile(vidFolder & "\" & finalname & "Converting.mp4", convFolder & "/" & finalname & "Converting.mp4")
+                    My.Computer.FileSystem.MoveFile(vidFolder & "\" & finalname & "Converting.mp4", convFolder & "/" & finalname & "Converting.mp4", True)
                 Catch ex As Exception
                 End Try
 
@@ -475,6 +485,7 @@ Public Class ConverterForm
                 Using mySR
                     'File has converted succesfully
                     resultValue = 1
+                    Timer1.Stop()
                     'File has changed so conversion is complete
                     Me.Enabled = True
                     ProgressBar1.Style = ProgressBarStyle.Blocks
@@ -496,7 +507,7 @@ Public Class ConverterForm
             'Move file to converted and rename back to old name.
             If resultValue = 1 Then
                 Try
-                    My.Computer.FileSystem.MoveFile(vidFolder & "\" & finalname & "Converting.mp4", convFolder & "/" & finalname & "Converting.mp4")
+                    My.Computer.FileSystem.MoveFile(vidFolder & "\" & finalname & "Converting.mp4", convFolder & "/" & finalname & "Converting.mp4", True)
                 Catch ex As Exception
 
                 End Try
@@ -536,6 +547,7 @@ Public Class ConverterForm
                 Using mySR
                     'File has been converted succesfully
                     resultValue = 1
+                    Timer1.Stop()
                     'File has changed so conversion is complete
                     Me.Enabled = True
                     ProgressBar1.Style = ProgressBarStyle.Blocks
@@ -558,7 +570,7 @@ Public Class ConverterForm
             'Move file to converted and rename back to old name.
             If resultValue = 1 Then
                 Try
-                    My.Computer.FileSystem.MoveFile(vidFolder & "\" & finalname & "Converting.m4v", convFolder & "/" & finalname & "Converting.m4v")
+                    My.Computer.FileSystem.MoveFile(vidFolder & "\" & finalname & "Converting.m4v", convFolder & "/" & finalname & "Converting.m4v", True)
                 Catch ex As Exception
 
                 End Try
@@ -596,6 +608,7 @@ Public Class ConverterForm
                 Using mySR
                     'File has been converted succesfully
                     resultValue = 1
+                    Timer1.Stop()
                     'File has changed so conversion is complete
                     Me.Enabled = True
                     ProgressBar1.Style = ProgressBarStyle.Blocks
@@ -618,7 +631,7 @@ Public Class ConverterForm
             'Move file to converted and rename back to old name.
             If resultValue = 1 Then
                 Try
-                    My.Computer.FileSystem.MoveFile(vidFolder & "\" & finalname & "Converting.flv", convFolder & "/" & finalname & "Converting.flv")
+                    My.Computer.FileSystem.MoveFile(vidFolder & "\" & finalname & "Converting.flv", convFolder & "/" & finalname & "Converting.flv", True)
                 Catch ex As Exception
                 End Try
 
@@ -648,6 +661,10 @@ Public Class ConverterForm
             Timer1.Stop()
 
             Dim msgSearchFailed As Integer = MessageBox.Show("Your conversion failed." & vbCrLf & vbCrLf & "Please try to convert to a different format.", "Converting Error", MessageBoxButtons.OK)
+            ' The source gets back the name with spaces that ButtonX1_Click took from it.
+            If fullFileName.Contains(" ") Then
+                My.Computer.FileSystem.RenameFile(vidFolder & "\" & finalname & actualExtension, FileNameOnly & actualExtension)
+            End If
 
             Timer1.Stop()
             ProgressBar1.Visible = False

@@ -177,8 +177,10 @@ Partial Public Class Form1
                 ' with 500000 b/s (500 kb/s) video, and 22050 Hz stereo audio at 64000 b/s (64
                 ' kb/s).
                 proc.StartInfo.Arguments = "-i " & FileArgument(inputBase & ext) & " -s 320x240 -qscale 1 -r 24 -b 500000 -ar 22050 -ab 64000 -ac 2 " & FileArgument(outputBase & "Converting.mov")
-                ' Start returns without waiting for the encoder to finish.
+                ' Start returns without waiting for the encoder to finish; Dispose releases only the
+                ' handle, and the encoder runs on.
                 proc.Start()
+                proc.Dispose()
             ElseIf ComboBoxItem1.SelectedIndex = 1 Then
                 Dim fullPath As String = GetCurrentVideoFullPath()
                 Dim baseName As String = Path.GetFileNameWithoutExtension(fullPath)
@@ -215,6 +217,7 @@ Partial Public Class Form1
                 ' stereo audio at 128 kb/s.
                 proc.StartInfo.Arguments = "-i " & FileArgument(inputBase & ext) & " -vcodec mpeg4 -qscale 1 -s 640x480 -r 29 -b 1500000 -ar 44100 -ab 128000 -ac 2 " & FileArgument(outputBase & "Converting.mp4")
                 proc.Start()
+                proc.Dispose()
             ElseIf ComboBoxItem1.SelectedIndex = 2 Then
                 Dim fullPath As String = GetCurrentVideoFullPath()
                 Dim baseName As String = Path.GetFileNameWithoutExtension(fullPath)
@@ -250,6 +253,7 @@ Partial Public Class Form1
                 ' Builds the same mp4 command as index 1.
                 proc.StartInfo.Arguments = "-i " & FileArgument(inputBase & ext) & " -vcodec mpeg4 -qscale 1 -s 640x480 -r 29 -b 1500000 -ar 44100 -ab 128000 -ac 2 " & FileArgument(outputBase & "Converting.mp4")
                 proc.Start()
+                proc.Dispose()
             ElseIf ComboBoxItem1.SelectedIndex = 3 Then
                 Dim fullPath As String = GetCurrentVideoFullPath()
                 Dim baseName As String = Path.GetFileNameWithoutExtension(fullPath)
@@ -286,6 +290,7 @@ Partial Public Class Form1
                 ' 128 kb/s.
                 proc.StartInfo.Arguments = "-i " & FileArgument(inputBase & ext) & " -s 320x240 -qscale 1 -b 50000 -ar 22050 -ab 128000 -ac 2 " & FileArgument(outputBase & "Converting.m4v")
                 proc.Start()
+                proc.Dispose()
             ElseIf ComboBoxItem1.SelectedIndex = 4 Then
                 Dim fullPath As String = GetCurrentVideoFullPath()
                 Dim baseName As String = Path.GetFileNameWithoutExtension(fullPath)
@@ -321,6 +326,7 @@ Partial Public Class Form1
                 ' Same as index 3 except the audio sample rate is 44100 Hz.
                 proc.StartInfo.Arguments = "-i " & FileArgument(inputBase & ext) & " -s 320x240 -qscale 1 -b 50000 -ar 44100 -ab 128000 -ac 2 " & FileArgument(outputBase & "Converting.flv")
                 proc.Start()
+                proc.Dispose()
             End If
             If mode = "Convert" Then
                 Timer1.Start()

@@ -71,7 +71,8 @@ Partial Public Class Form1
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\" & subKey, "Video Download Converter.exe", "9999", Microsoft.Win32.RegistryValueKind.DWord)
         End If
         AddSearchingFolders(My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\Video Download Converter\")
-        If My.Computer.FileSystem.DirectoryExists("") = True Then
+        ' A saved folder that exists is kept; otherwise the default under Documents is made and saved.
+        If My.Computer.FileSystem.DirectoryExists(My.Settings.VideoFolder) = True Then
 
         Else
             My.Computer.FileSystem.CreateDirectory(My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\Video Download Converter\Downloads")
@@ -79,7 +80,7 @@ Partial Public Class Form1
             My.Settings.Save()
         End If
 
-        If My.Computer.FileSystem.DirectoryExists("") = True Then
+        If My.Computer.FileSystem.DirectoryExists(My.Settings.ConversionFolder) = True Then
 
         Else
             My.Computer.FileSystem.CreateDirectory(My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\Video Download Converter\Conversions")
@@ -87,7 +88,7 @@ Partial Public Class Form1
             My.Settings.Save()
         End If
 
-        If My.Computer.FileSystem.DirectoryExists("") = True Then
+        If My.Computer.FileSystem.DirectoryExists(My.Settings.AlbumsFolder) = True Then
 
         Else
             My.Computer.FileSystem.CreateDirectory(My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\Video Download Converter\Albums")
@@ -149,6 +150,9 @@ Partial Public Class Form1
         Dim VideoFiles As FileInfo()
         Dim VideoFile As FileInfo
         ListBox1.Items.Clear()
+        ' Clearing raises no SelectedIndexChanged, so the buttons for the selection are disabled here.
+        ButtonItem1.Enabled = False
+        ButtonItem6.Enabled = False
         For Each StoredFolder As String In secondList
             ' Only the root is checked, so its Downloads subfolder must exist or GetFiles throws.
             If My.Computer.FileSystem.DirectoryExists(StoredFolder) = True Then
@@ -176,6 +180,7 @@ Partial Public Class Form1
         Dim Folder As DirectoryInfo
         Dim ConversionsFile As FileInfo
         ListBox2.Items.Clear()
+        ButtonItem7.Enabled = False
         For Each StoredFolder As String In secondList
             If My.Computer.FileSystem.DirectoryExists(StoredFolder) = True Then
                 Dim Convfolder As New DirectoryInfo(StoredFolder & "Downloads")

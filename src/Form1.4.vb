@@ -30,6 +30,7 @@ Partial Public Class Form1
                 If proc.Responding = False Then
                     proc.Kill()
                 End If
+                proc.Dispose()
             Next proc
 
             ' The selected index fixes the output extension: 0 .mov, 1 .mp4, 2 .mp4, 3 .m4v, 4
@@ -57,6 +58,8 @@ Partial Public Class Form1
                     Using sr As StreamReader = New StreamReader(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.mov")
 
                         ConversionFailed = 1
+                        ' Stopped before any box below, whose message loop would dispatch more ticks.
+                        Timer1.Stop()
 
                         Me.Enabled = True
                         ProgressBar1.Style = ProgressBarStyle.Blocks
@@ -92,10 +95,9 @@ Partial Public Class Form1
                 ' 0 means not ready yet, 1 means ready to file, -1 means failed and is handled
                 ' after the branches.
                 If ConversionFailed = 1 Then
-                    ' MoveFile without the overwrite flag throws if the target already exists.
-                    ' That throw is outside the Try, so the head item is not removed and Timer1 is
-                    ' not stopped. Windows accepts the "/" separator here the same as "\".
-                    My.Computer.FileSystem.MoveFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.mov", strConversionFolder & "/" & strCurrentFileNameNoExtAndAddCon & "Converting.mov")
+                    ' An output left in the conversion folder by an earlier run is overwritten.
+                    ' Windows accepts the "/" separator here the same as "\".
+                    My.Computer.FileSystem.MoveFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.mov", strConversionFolder & "/" & strCurrentFileNameNoExtAndAddCon & "Converting.mov", True)
 
                     If strCurrentFileName.Contains(" ") Then
                         ' Runs only when the name had spaces: the source in the download folder is
@@ -191,6 +193,7 @@ Partial Public Class Form1
                     Using sr As StreamReader = New StreamReader(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.mp4")
 
                         ConversionFailed = 1
+                        Timer1.Stop()
 
                         Me.Enabled = True
                         ProgressBar1.Style = ProgressBarStyle.Blocks
@@ -218,7 +221,7 @@ Partial Public Class Form1
                 End Try
 
                 If ConversionFailed = 1 Then
-                    My.Computer.FileSystem.MoveFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.mp4", strConversionFolder & "/" & strCurrentFileNameNoExtAndAddCon & "Converting.mp4")
+                    My.Computer.FileSystem.MoveFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.mp4", strConversionFolder & "/" & strCurrentFileNameNoExtAndAddCon & "Converting.mp4", True)
 
                     If strCurrentFileName.Contains(" ") Then
                         My.Computer.FileSystem.RenameFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & strCurrentFileExt, strCurrentFileNameNoExt & strCurrentFileExt)
@@ -297,6 +300,7 @@ Partial Public Class Form1
                     Using sr As StreamReader = New StreamReader(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.mp4")
 
                         ConversionFailed = 1
+                        Timer1.Stop()
 
                         Me.Enabled = True
                         ProgressBar1.Style = ProgressBarStyle.Blocks
@@ -324,7 +328,7 @@ Partial Public Class Form1
                 End Try
 
                 If ConversionFailed = 1 Then
-                    My.Computer.FileSystem.MoveFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.mp4", strConversionFolder & "/" & strCurrentFileNameNoExtAndAddCon & "Converting.mp4")
+                    My.Computer.FileSystem.MoveFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.mp4", strConversionFolder & "/" & strCurrentFileNameNoExtAndAddCon & "Converting.mp4", True)
 
                     If strCurrentFileName.Contains(" ") Then
                         My.Computer.FileSystem.RenameFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & strCurrentFileExt, strCurrentFileNameNoExt & strCurrentFileExt)
@@ -403,6 +407,7 @@ Partial Public Class Form1
                     Using sr As StreamReader = New StreamReader(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.m4v")
 
                         ConversionFailed = 1
+                        Timer1.Stop()
 
                         Me.Enabled = True
                         ProgressBar1.Style = ProgressBarStyle.Blocks
@@ -430,7 +435,7 @@ Partial Public Class Form1
                 End Try
 
                 If ConversionFailed = 1 Then
-                    My.Computer.FileSystem.MoveFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.m4v", strConversionFolder & "/" & strCurrentFileNameNoExtAndAddCon & "Converting.m4v")
+                    My.Computer.FileSystem.MoveFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.m4v", strConversionFolder & "/" & strCurrentFileNameNoExtAndAddCon & "Converting.m4v", True)
 
                     If strCurrentFileName.Contains(" ") Then
                         My.Computer.FileSystem.RenameFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & strCurrentFileExt, strCurrentFileNameNoExt & strCurrentFileExt)
@@ -509,6 +514,7 @@ Partial Public Class Form1
                     Using sr As StreamReader = New StreamReader(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.flv")
 
                         ConversionFailed = 1
+                        Timer1.Stop()
 
                         Me.Enabled = True
                         ProgressBar1.Style = ProgressBarStyle.Blocks
@@ -536,7 +542,7 @@ Partial Public Class Form1
                 End Try
 
                 If ConversionFailed = 1 Then
-                    My.Computer.FileSystem.MoveFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.flv", strConversionFolder & "/" & strCurrentFileNameNoExtAndAddCon & "Converting.flv")
+                    My.Computer.FileSystem.MoveFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & "Converting.flv", strConversionFolder & "/" & strCurrentFileNameNoExtAndAddCon & "Converting.flv", True)
 
                     If strCurrentFileName.Contains(" ") Then
                         My.Computer.FileSystem.RenameFile(StrDownloadFolder & "\" & strCurrentFileNameNoExtAndAddCon & strCurrentFileExt, strCurrentFileNameNoExt & strCurrentFileExt)

@@ -12,8 +12,8 @@ Partial Public Class Form1
         Dim playerc As String = application_path & "mplayerc.exe"
 
 
-        ' Needs a selected item; with none, SelectedItem is Nothing and this line throws before
-        ' the Try is reached.
+        ' Needs a selected item; the button is enabled only while one is selected, and refreshing
+        ' the list disables it.
         Dim folder_path As String = GetDownloadedFilePath(ListBox1.SelectedItem.ToString)
         ' Quotes keep a path with spaces as one argument to the player. /play is passed after the
         ' closing quote.
@@ -23,10 +23,11 @@ Partial Public Class Form1
 
         Startplayer.CreateNoWindow = True
         Startplayer.WindowStyle = ProcessWindowStyle.Normal
-        ' A failed launch is swallowed with no message to the user.
+        ' A failed launch is shown to the user.
         Try
             Process.Start(Startplayer)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub ButtonItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItem7.Click
@@ -46,6 +47,7 @@ Partial Public Class Form1
         Try
             Process.Start(Startplayer)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub ButtonItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItem6.Click
@@ -586,7 +588,8 @@ Partial Public Class Form1
         Me.AddTextToNavLog("LocationChanged " + Me.WebBrowser2.Url.ToString())
     End Sub
     Private Sub OnWeb01(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebBrowser2.Navigating
-        Me.AddTextToNavLog("Navigating " + Me.WebBrowser2.Url.ToString())
+        ' Before the first page the browser has no Url yet.
+        Me.AddTextToNavLog("Navigating " + If(Me.WebBrowser2.Url Is Nothing, "", Me.WebBrowser2.Url.ToString()))
     End Sub
     Private Sub OnWeb02(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebBrowser2.Navigated
         Me.AddTextToNavLog("Navigated " + Me.WebBrowser2.Url.ToString())

@@ -50,7 +50,7 @@ Partial Class LoadingFiles
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Lime
-        Me.ClientSize = New System.Drawing.Size(378, 0)
+        Me.ClientSize = New System.Drawing.Size(378, 97)
         Me.Controls.Add(Me.ProgressBar1)
         Me.Controls.Add(Me.LabelX1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D

@@ -22,6 +22,10 @@ Public Class MyVideosTests
             Assert.True(form.ButtonItem1.Enabled)
             form.ButtonItem1.RaiseClick()
             Gui.WaitFor(Function() File.Exists(PlayerLog()) AndAlso File.ReadAllText(PlayerLog()).Contains(VDC.My.MySettings.Default.VideoFolder & "\" & name & ".flv /play"))
+            ' A refreshed list, as after a download, has no selection and nothing to play.
+            GetType(Form1).GetMethod("UpdateDownloadsList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, Nothing)
+            Assert.False(form.ButtonItem1.Enabled)
+            form.ListBox1.SelectedItem = name & ".flv"
 
             form.ComboBoxItem1.SelectedIndex = 2
             form.ButtonItem6.RaiseClick()
@@ -34,6 +38,8 @@ Public Class MyVideosTests
             form.ListBox2.SelectedItem = name & ".mp4"
             form.ButtonItem7.RaiseClick()
             Gui.WaitFor(Function() File.ReadAllText(PlayerLog()).Contains(VDC.My.MySettings.Default.ConversionFolder & "\" & name & ".mp4 /play"))
+            GetType(Form1).GetMethod("UpdateConvesionsList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, Nothing)
+            Assert.False(form.ButtonItem7.Enabled)
         End Sub)
     End Sub
 End Class

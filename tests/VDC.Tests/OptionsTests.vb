@@ -58,13 +58,24 @@ Public Class OptionsTests
             Assert.Equal(settings.iTunesFolder, form.ComboItem22.Text)
             Assert.Equal({"Browse For Folder", "Browse For Folder", "Browse For Folder"}, asked)
         End Sub)
+        ' Folders chosen earlier are kept at the next start while they exist.
+        Dim chosen As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "vdc-chosen-" & Guid.NewGuid().ToString("N"))).FullName
+        settings.VideoFolder = chosen
+        settings.ConversionFolder = chosen
+        settings.Save()
         Dim saved = {settings.AutoConversion, settings.Color, settings.DefaultFormat, settings.ConversionFolder, settings.iTunesUpdate}
         settings.Reload()
         Assert.Equal(saved, {settings.AutoConversion, settings.Color, settings.DefaultFormat, settings.ConversionFolder, settings.iTunesUpdate})
         MainWindow.Use(Sub(form)
             Assert.True(form.CheckBoxItem8.Checked)
             Assert.Equal(4, form.ComboBoxItem1.SelectedIndex)
+            Assert.Equal(chosen, form.ComboItem17.Text)
+            Assert.Equal(chosen, form.ComboItem15.Text)
         End Sub)
+        ' The next start makes the default folders again.
+        settings.VideoFolder = ""
+        settings.ConversionFolder = ""
+        settings.Save()
     End Sub
 
     <Fact>
