@@ -88,11 +88,9 @@ Public Class CapturerBase
         Dim words As String()
         Dim item As String
         Dim itemCount As Integer
-        Dim failure As String
 
         words = Split(line, " ")
         itemCount = words.GetLength(0)
-        failure = ""
 
         If (itemCount = 3) Then
             item = words(1)
@@ -261,8 +259,8 @@ Public Class CapturerBase
                 End If
                 Try
                     webresponse = CType(web.GetResponse(), HttpWebResponse)
-                    response = CType(webresponse.GetResponseStream(), IO.Stream)
-                    responseBinaryReader = New BinaryReader(CType(response, IO.Stream))
+                    response = webresponse.GetResponseStream()
+                    responseBinaryReader = New BinaryReader(response)
 
                     localFile = New FileStream(fileName, FileMode.CreateNew, FileAccess.Write, FileShare.Write)
                     responseBinaryWriter = New BinaryWriter(localFile)
@@ -294,7 +292,7 @@ Public Class CapturerBase
                             If (percentage <> lastPercentage) Then
                                 If percentage >= 0 AndAlso percentage < 100 Then
                                     cmdThread.ReportProgress(CInt(percentage))
-                                    lastPercentage = CInt(percentage)
+                                    lastPercentage = percentage
                                 End If
                             End If
                         End If
@@ -343,8 +341,7 @@ Public Class CapturerBase
                     End If
                 End If
 
-                ' 6 and 7 are the values of DialogResult.Yes and DialogResult.No.
-                If (userChoice = 6) Then
+                If (userChoice = DialogResult.Yes) Then
                     keepTrying = True
                     ' The file is opened with FileMode.CreateNew, which fails if it exists. The
                     ' partial file must be deleted before a retry.
@@ -354,14 +351,14 @@ Public Class CapturerBase
                         Catch ex
                         End Try
                     End If
-                ElseIf userChoice = 7 Then
+                ElseIf userChoice = DialogResult.No Then
                     cmdThread.ReportProgress(-1)
                 End If
             End If
         Loop While keepTrying
         ' UnknownError here means nothing was downloaded, for example when there is no Host
         ' header. It is reported as -1 unless the No branch already reported it.
-        If finished = WebExceptionStatus.UnknownError And userChoice <> 7 Then
+        If finished = WebExceptionStatus.UnknownError And userChoice <> DialogResult.No Then
             cmdThread.ReportProgress(-1)
         End If
         Return finished
@@ -491,7 +488,6 @@ Public Class CapturerBase
     ''' </summary>
     Protected Shared Function CanIgnoreURL(ByVal host As String, ByVal relativePath As String)
         Dim filePath As String
-        Dim absolutePath As String
         Dim extension As String
         Dim ignore As Boolean = False
 
@@ -510,7 +506,6 @@ Public Class CapturerBase
                 absoluteUri = New Uri(baseUri, relativePath)
                 If (absoluteUri.IsAbsoluteUri) Then
                     If (absoluteUri.Query Is Nothing) Or (absoluteUri.Query = "") Then
-                        absolutePath = absoluteUri.AbsolutePath
                         filePath = absoluteUri.LocalPath
                         extension = IO.Path.GetExtension(filePath)
 
@@ -537,17 +532,17 @@ Public Class CapturerBase
         End If
         ' Substring(1) drops the first character, so a returned ".flv" is stored as "flv".
         video.info.extension = Utils.GetFileExtension(video.contentType, video.directRequest.url).Substring(1)
-        Dim isAdd As Boolean = IsYoutubeAdd(video)
+        Dim isAd As Boolean = IsYoutubeAd(video)
         If (video.directRequest.IsSet AndAlso video.directRequest.url.Host.Contains("www.youtube.com")) Or _
            (video.redirectRequest.IsSet AndAlso video.redirectRequest.url.Host.Contains("www.youtube.com")) Then
-            ' YouTube tracking requests are treated as ads like those IsYoutubeAdd finds.
+            ' YouTube tracking requests are treated as ads like those IsYoutubeAd finds.
             If video.directRequest.url.AbsolutePath.Contains("/ptracking") Or _
                (video.redirectRequest.IsSet AndAlso video.redirectRequest.url.AbsolutePath.Contains("/ptracking")) Then
-                isAdd = True
+                isAd = True
             End If
         End If
         ' Only non-ad videos are listed. The event is raised outside the lock.
-        If (Not isAdd) Then
+        If (Not isAd) Then
             SyncLock (videolist)
                 videolist.Add(video)
             End SyncLock
@@ -573,7 +568,7 @@ Public Class CapturerBase
     ''' Items of length 0 are never chosen, and on a tie the first item wins. Returns "" when no
     ''' item has a positive length.
     ''' </summary>
-    Protected Function GetLargetFileURL() As String
+    Protected Function GetLargestFileURL() As String
         Dim url As String = ""
         Dim max As Integer
         SyncLock (videolist)
@@ -589,10 +584,10 @@ Public Class CapturerBase
     End Function
 
     ''' <summary>
-    ''' Same selection rule as GetLargetFileURL. Returns an empty VideoInfo when no item has a
+    ''' Same selection rule as GetLargestFileURL. Returns an empty VideoInfo when no item has a
     ''' positive length.
     ''' </summary>
-    Protected Function GetLargetstVideoInfo() As VideoInfo
+    Protected Function GetLargestVideoInfo() As VideoInfo
         Dim videoInfo As VideoInfo = New VideoInfo
         Dim max As Integer
         SyncLock (videolist)
@@ -647,38 +642,38 @@ Public Class CapturerBase
     ''' info.name must already be set, since it holds the host name and the doubleclick check reads
     ''' it. The redirect request is examined only when the direct request is not set.
     ''' </summary>
-    Private Function IsYoutubeAdd(ByRef video As VideoItem) As Boolean
-        Dim isAdd As Boolean
+    Private Function IsYoutubeAd(ByRef video As VideoItem) As Boolean
+        Dim isAd As Boolean
 
-        isAdd = video.info.name.ToLower.Contains("ad-emea.doubleclick.net") Or video.info.name.ToLower.Contains("doubleclick")
+        isAd = video.info.name.ToLower.Contains("ad-emea.doubleclick.net") Or video.info.name.ToLower.Contains("doubleclick")
 
-        If (Not isAdd) Then
+        If (Not isAd) Then
             If (video.directRequest.IsSet) Then
                 If (video.directRequest.url.AbsoluteUri.Contains("web_video_ads")) Then
                     If (video.directRequest.url.Query = "") Then
-                        isAdd = True
+                        isAd = True
                     End If
                 End If
 
                 If (video.directRequest.url.Query.Contains("cms_redirect=yes")) Then
-                    isAdd = True
+                    isAd = True
                 End If
 
             ElseIf (video.redirectRequest.IsSet) Then
 
                 If (video.redirectRequest.url.AbsoluteUri.Contains("web_video_ads")) Then
                     If (video.redirectRequest.url.Query = "") Then
-                        isAdd = True
+                        isAd = True
                     End If
                 End If
 
                 If (video.redirectRequest.url.Query.Contains("cms_redirect=yes")) Then
-                    isAdd = True
+                    isAd = True
                 End If
             End If
         End If
 
-        Return isAdd
+        Return isAd
 
 
     End Function
