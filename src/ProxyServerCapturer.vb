@@ -39,9 +39,9 @@ Public NotInheritable Class ProxyServerCapturer
 			End If
 
 			newProxySettings.proxyServer = m_Address.ToString() & ":" & DefaultPort.ToString()
-			' 2 is PROXY_TYPE_PROXY, written as INTERNET_PER_CONN_FLAGS in SetCurrent.
-			newProxySettings.dwAccessType = 2
-			newProxySettings.proxyBybass = "local"
+			' Written as INTERNET_PER_CONN_FLAGS in SetCurrent.
+			newProxySettings.dwAccessType = ProxySettings.InetOptions.PROXY_TYPE_PROXY
+			newProxySettings.proxyBypass = "local"
 			newProxySettings.SetCurrent()
 
 			' Handlers are attached before Start so the first responses are not missed.
@@ -419,7 +419,7 @@ Public Class ProxySettings
 
 	Public dwAccessType As Integer
 	Public proxyServer As String
-	Public proxyBybass As String
+	Public proxyBypass As String
 
 	Private Sub New()
 	End Sub
@@ -437,13 +437,13 @@ Public Class ProxySettings
 
 			bSuccess = InternetQueryOption(IntPtr.Zero, INTERNET_OPTION_PROXY, lpBuffer, len)
 
-			Dim nifo_ptr As New INTERNET_PROXY_INFO
-			System.Runtime.InteropServices.Marshal.PtrToStructure(lpBuffer, nifo_ptr)
+			Dim proxyInfo As New INTERNET_PROXY_INFO
+			System.Runtime.InteropServices.Marshal.PtrToStructure(lpBuffer, proxyInfo)
 
-			res.dwAccessType = nifo_ptr.dwAccessType
+			res.dwAccessType = proxyInfo.dwAccessType
 			' Proxy strings are read as ANSI, matching the ANSI strings SetCurrent writes.
-			res.proxyServer = System.Runtime.InteropServices.Marshal.PtrToStringAnsi(nifo_ptr.lpszProxy)
-			res.proxyBybass = System.Runtime.InteropServices.Marshal.PtrToStringAnsi(nifo_ptr.lpszProxyBypass)
+			res.proxyServer = System.Runtime.InteropServices.Marshal.PtrToStringAnsi(proxyInfo.lpszProxy)
+			res.proxyBypass = System.Runtime.InteropServices.Marshal.PtrToStringAnsi(proxyInfo.lpszProxyBypass)
 
 			System.Runtime.InteropServices.Marshal.FreeHGlobal(lpBuffer)
 		End If
@@ -452,9 +452,9 @@ Public Class ProxySettings
 	End Function
 
 	Public Sub SetCurrent()
-		' The handle itself is opened with access type 1, INTERNET_OPEN_TYPE_DIRECT, which ignores
-		' the proxy name and bypass list; they are "" because Mono can't pass Nothing for them.
-		Dim hInternet As IntPtr = InternetOpen(Diagnostics.Process.GetCurrentProcess().MainModule.FileName, 1, "", "", 0)
+		' The handle itself is opened with INTERNET_OPEN_TYPE_DIRECT, which ignores the proxy name
+		' and bypass list; they are "" because Mono can't pass Nothing for them.
+		Dim hInternet As IntPtr = InternetOpen(Diagnostics.Process.GetCurrentProcess().MainModule.FileName, INTERNET_OPEN_TYPE_DIRECT, "", "", 0)
 
 		Dim p As IntPtr
 		Dim OptionList As New INTERNET_PER_CONN_OPTION_LIST
@@ -469,9 +469,9 @@ Public Class ProxySettings
 		Options(1).pszValue = System.Runtime.InteropServices.Marshal.StringToHGlobalAnsi(proxyServer)
 
 		Options(2).dwOption = ProxySettings.InetOptions.INTERNET_PER_CONN_PROXY_BYPASS
-		Options(2).pszValue = System.Runtime.InteropServices.Marshal.StringToHGlobalAnsi(proxyBybass)
+		Options(2).pszValue = System.Runtime.InteropServices.Marshal.StringToHGlobalAnsi(proxyBypass)
 
-		Dim b(3 * tsize + 0) As Byte
+		Dim b(3 * tsize) As Byte
 
 		Options(0).GetBytes.CopyTo(b, 0)
 		Options(1).GetBytes.CopyTo(b, tsize)
@@ -491,9 +491,8 @@ Public Class ProxySettings
 		' The block is new, so there is no old structure in it to free first.
 		System.Runtime.InteropServices.Marshal.StructureToPtr(OptionList, p, False)
 
-		' 75 is INTERNET_OPTION_PER_CONNECTION_OPTION. A null handle sets the system's settings; a
-		' session handle would change only that session.
-		Dim bReturn As Boolean = InternetSetOption(IntPtr.Zero, 75, p, nSize)
+		' A null handle sets the system's settings; a session handle would change only that session.
+		InternetSetOption(IntPtr.Zero, ProxySettings.InetOptions.INTERNET_OPTION_PER_CONNECTION_OPTION, p, nSize)
 
 		' Each block is released with the free that matches its allocator: HGlobal for the
 		' list and strings, CoTaskMem for the option array.

@@ -27,7 +27,7 @@ Public Class StartTests
                     Dim running As ProxySettings = ProxySettings.GetCurrent()
                     Assert.Equal("127.0.0.1:10101", running.proxyServer)
                     Assert.Equal(2, running.dwAccessType)
-                    Assert.Equal("local", running.proxyBybass)
+                    Assert.Equal("local", running.proxyBypass)
                     Using client As New Net.Sockets.TcpClient("127.0.0.1", 10101)
                     End Using
 
