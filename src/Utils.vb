@@ -123,7 +123,6 @@ Module Utils
 					' With queryIsAllowed False, any query gives "". With it True,
 					' "/v/clip.MP4?x=1" gives ".MP4", keeping its case.
 					If (url.Query Is Nothing) Or (url.Query = "") Then
-						Dim s1 As String = url.AbsolutePath
 						Dim s2 As String = url.LocalPath
 						extension = Path.GetExtension(s2)
 					End If

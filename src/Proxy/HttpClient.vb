@@ -141,7 +141,7 @@ Namespace Proxy
 							port = state.request.Url.Port
 							'we know here url should always be in a form of "host:port", e.g.:
 							'CONNECT www.google.com:443 HTTP/1.1
-							If port < 0 OrElse [String].IsNullOrEmpty(strHost) Then
+							If port < 0 OrElse String.IsNullOrEmpty(strHost) Then
 								'failed to parse url correctly?
 								Dim parsedUri As Uri = Utils.UriFromHostString(state.request.Url.ToString())
 								' Each part is filled in only when missing, so a valid port from
@@ -153,7 +153,7 @@ Namespace Proxy
 										port = 443
 									End If
 								End If
-								If [String].IsNullOrEmpty(strHost) Then
+								If String.IsNullOrEmpty(strHost) Then
 									strHost = parsedUri.Host
 								End If
 							End If
@@ -276,7 +276,7 @@ Namespace Proxy
 				If state.request.Method = HttpRequestStatus.RequestMethod.ConnectMethod AndAlso m_Proxy Is Nothing Then
 					' For an HTTP/1.1 request this gives "HTTP/1.1 200 Connection established", a
 					' Proxy-Agent line, then the empty line that ends the headers.
-					Dim statusLine As [String] = state.request.HttpVersion & " 200 Connection established" & vbCr & vbLf & "Proxy-Agent: " & Application.ProductName & " Proxy Server" & vbCr & vbLf & vbCr & vbLf
+					Dim statusLine As String = state.request.HttpVersion & " 200 Connection established" & vbCr & vbLf & "Proxy-Agent: " & Application.ProductName & " Proxy Server" & vbCr & vbLf & vbCr & vbLf
 					state.establishedConnectionMessage = Encoding.ASCII.GetBytes(statusLine)
 					state.establishedConnectionMessageBytesSent = 0
 					sourceSocket.BeginSend(state.establishedConnectionMessage, 0, state.establishedConnectionMessage.Length, SocketFlags.None, New AsyncCallback(AddressOf OnConnectionEstablishedSent), state)
@@ -525,7 +525,7 @@ Namespace Proxy
 		''' none. A Location that is not an absolute URI is skipped.
 		''' </summary>
 		Protected Function FindRedirect(ByVal req As HttpRequest) As Integer
-			Dim hist_size As Integer = m_History.Count
+			Dim redirectIndex As Integer = m_History.Count
 			If m_History.Count > 0 Then
 				For n As Integer = m_History.Count - 1 To 0 Step -1
 					If m_History(n).response.StatusCode = 301 Then
@@ -539,14 +539,14 @@ Namespace Proxy
 
 							'if Uri is valid
 							If redirection_uri IsNot Nothing AndAlso Uri.Compare(redirection_uri, req.Url, UriComponents.HttpRequestUrl, UriFormat.UriEscaped, StringComparison.CurrentCultureIgnoreCase) = 0 Then
-								hist_size = n
+								redirectIndex = n
 								Exit For
 							End If
 						End If
 					End If
 				Next n
 			End If
-			Return hist_size
+			Return redirectIndex
 		End Function
 
 

@@ -140,7 +140,6 @@ Partial Public Class HttpRequest
         Dim HostAsString As String = Nothing
         Dim uriKind As UriKind
 
-        HostAsString = Nothing
         ' The dictionary is case-sensitive, so a field written "host:" is not found and the method
         ' returns False.
         m_HeaderFields.TryGetValue("Host", HostAsString)

@@ -24,7 +24,7 @@ Public MustInherit Class Listener
 	Protected MustOverride Sub OnAccept(ByVal ar As IAsyncResult)
 
 	Public Sub New(ByVal port As Integer, ByVal address As IPAddress)
-		MyBase.new()
+		MyBase.New()
 		m_Port = port
 		m_Address = address
 	End Sub
