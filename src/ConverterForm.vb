@@ -660,7 +660,7 @@ Public Class ConverterForm
         If resultValue = -1 Then
             Timer1.Stop()
 
-            Dim msgSearchFailed As Integer = MessageBox.Show("Your conversion failed." & vbCrLf & vbCrLf & "Please try to convert to a different format.", "Converting Error", MessageBoxButtons.OK)
+            Dim msgConversionFailed As Integer = MessageBox.Show("Your conversion failed." & vbCrLf & vbCrLf & "Please try to convert to a different format.", "Converting Error", MessageBoxButtons.OK)
             ' The source gets back the name with spaces that ButtonX1_Click took from it.
             If fullFileName.Contains(" ") Then
                 My.Computer.FileSystem.RenameFile(vidFolder & "\" & finalname & actualExtension, FileNameOnly & actualExtension)

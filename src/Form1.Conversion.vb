@@ -42,9 +42,7 @@ Partial Public Class Form1
                 Dim StrDownloadFolder As String = ListViewEx1.Items(0).SubItems(2).Text
                 Dim strConversionFolder As String = ComboItem15.Text
                 Dim strCurrentFileNameNoExt As String = Path.GetFileNameWithoutExtension(strCurrentVideoFullPath)
-                Dim strCurrentFileNameNoExtAndSpaces As String = strCurrentFileNameNoExt.Replace(" ", "")
                 Dim strCurrentFileName As String = Path.GetFileName(strCurrentVideoFullPath)
-                Dim strCurrentFileNameNoSpaces As String = strCurrentFileName.Replace(" ", "")
                 ' The expected output is the file name without extension, spaces removed, plus
                 ' "Converting" and the target extension. Example: "My Clip.flv" is expected as
                 ' "MyClipConverting.mov" in the download folder.
@@ -120,8 +118,6 @@ Partial Public Class Form1
                     ' Nothing in this method starts Timer1 again.
                     Timer1.Stop()
 
-                    Dim directory As New System.IO.DirectoryInfo(My.Settings.VideoFolder)
-
                     Dim i As Integer
                     i = ListViewEx1.Items.Count
                     ' Item 0 is the download just filed, and the next one moves up to index 0.
@@ -140,7 +136,7 @@ Partial Public Class Form1
 
                         ComboItem15.Text = My.Settings.ConversionFolder
 
-                        UpdateConvesionsList()
+                        UpdateConversionsList()
 
                         ' Column layout of a queue item: text is the name, 1 the extension, 2 the
                         ' folder, 3 the URL, 5 the status. Each item needs at least six subitems.
@@ -158,7 +154,7 @@ Partial Public Class Form1
 
                         ComboItem15.Text = My.Settings.ConversionFolder
 
-                        UpdateConvesionsList()
+                        UpdateConversionsList()
 
                         ' Only the URL and extension labels are cleared. DLVName, DLVFolder and
                         ' DLVStatus keep the last values.
@@ -183,9 +179,7 @@ Partial Public Class Form1
                 Dim StrDownloadFolder As String = ListViewEx1.Items(0).SubItems(2).Text
                 Dim strConversionFolder As String = ComboItem15.Text
                 Dim strCurrentFileNameNoExt As String = Path.GetFileNameWithoutExtension(strCurrentVideoFullPath)
-                Dim strCurrentFileNameNoExtAndSpaces As String = strCurrentFileNameNoExt.Replace(" ", "")
                 Dim strCurrentFileName As String = Path.GetFileName(strCurrentVideoFullPath)
-                Dim strCurrentFileNameNoSpaces As String = strCurrentFileName.Replace(" ", "")
                 Dim strCurrentFileNameNoExtAndAddCon As String = strCurrentFileNameNoExt.Replace(" ", "")
                 Dim strCurrentFileExt As String = Path.GetExtension(strCurrentVideoFullPath)
 
@@ -235,8 +229,6 @@ Partial Public Class Form1
                     End If
                     Timer1.Stop()
 
-                    Dim directory As New System.IO.DirectoryInfo(My.Settings.VideoFolder)
-
                     Dim i As Integer
                     i = ListViewEx1.Items.Count
                     ListViewEx1.Items.RemoveAt(0)
@@ -252,7 +244,7 @@ Partial Public Class Form1
 
                         ComboItem15.Text = My.Settings.ConversionFolder
 
-                        UpdateConvesionsList()
+                        UpdateConversionsList()
 
                         DLVName.Text = ListViewEx1.Items(0).Text    ' UPDATE CURRENT DOWNLOAD VIDEO INFO
                         CurrentFileExt.Text = ListViewEx1.Items(0).SubItems(1).Text
@@ -268,7 +260,7 @@ Partial Public Class Form1
 
                         ComboItem15.Text = My.Settings.ConversionFolder
 
-                        UpdateConvesionsList()
+                        UpdateConversionsList()
 
                         DLVURL.Text = ""
                         CurrentFileExt.Text = ""
@@ -290,9 +282,7 @@ Partial Public Class Form1
                 Dim StrDownloadFolder As String = ListViewEx1.Items(0).SubItems(2).Text
                 Dim strConversionFolder As String = ComboItem15.Text
                 Dim strCurrentFileNameNoExt As String = Path.GetFileNameWithoutExtension(strCurrentVideoFullPath)
-                Dim strCurrentFileNameNoExtAndSpaces As String = strCurrentFileNameNoExt.Replace(" ", "")
                 Dim strCurrentFileName As String = Path.GetFileName(strCurrentVideoFullPath)
-                Dim strCurrentFileNameNoSpaces As String = strCurrentFileName.Replace(" ", "")
                 Dim strCurrentFileNameNoExtAndAddCon As String = strCurrentFileNameNoExt.Replace(" ", "")
                 Dim strCurrentFileExt As String = Path.GetExtension(strCurrentVideoFullPath)
 
@@ -342,8 +332,6 @@ Partial Public Class Form1
                     End If
                     Timer1.Stop()
 
-                    Dim directory As New System.IO.DirectoryInfo(My.Settings.VideoFolder)
-
                     Dim i As Integer
                     i = ListViewEx1.Items.Count
                     ListViewEx1.Items.RemoveAt(0)
@@ -359,7 +347,7 @@ Partial Public Class Form1
 
                         ComboItem15.Text = My.Settings.ConversionFolder
 
-                        UpdateConvesionsList()
+                        UpdateConversionsList()
 
                         DLVName.Text = ListViewEx1.Items(0).Text    ' UPDATE CURRENT DOWNLOAD VIDEO INFO
                         CurrentFileExt.Text = ListViewEx1.Items(0).SubItems(1).Text
@@ -375,7 +363,7 @@ Partial Public Class Form1
 
                         ComboItem15.Text = My.Settings.ConversionFolder
 
-                        UpdateConvesionsList()
+                        UpdateConversionsList()
 
                         DLVURL.Text = ""
                         CurrentFileExt.Text = ""
@@ -397,9 +385,7 @@ Partial Public Class Form1
                 Dim StrDownloadFolder As String = ListViewEx1.Items(0).SubItems(2).Text
                 Dim strConversionFolder As String = ComboItem15.Text
                 Dim strCurrentFileNameNoExt As String = Path.GetFileNameWithoutExtension(strCurrentVideoFullPath)
-                Dim strCurrentFileNameNoExtAndSpaces As String = strCurrentFileNameNoExt.Replace(" ", "")
                 Dim strCurrentFileName As String = Path.GetFileName(strCurrentVideoFullPath)
-                Dim strCurrentFileNameNoSpaces As String = strCurrentFileName.Replace(" ", "")
                 Dim strCurrentFileNameNoExtAndAddCon As String = strCurrentFileNameNoExt.Replace(" ", "")
                 Dim strCurrentFileExt As String = Path.GetExtension(strCurrentVideoFullPath)
 
@@ -449,8 +435,6 @@ Partial Public Class Form1
                     End If
                     Timer1.Stop()
 
-                    Dim directory As New System.IO.DirectoryInfo(My.Settings.VideoFolder)
-
                     Dim i As Integer
                     i = ListViewEx1.Items.Count
                     ListViewEx1.Items.RemoveAt(0)
@@ -466,7 +450,7 @@ Partial Public Class Form1
 
                         ComboItem15.Text = My.Settings.ConversionFolder
 
-                        UpdateConvesionsList()
+                        UpdateConversionsList()
 
                         DLVName.Text = ListViewEx1.Items(0).Text    ' UPDATE CURRENT DOWNLOAD VIDEO INFO
                         CurrentFileExt.Text = ListViewEx1.Items(0).SubItems(1).Text
@@ -482,7 +466,7 @@ Partial Public Class Form1
 
                         ComboItem15.Text = My.Settings.ConversionFolder
 
-                        UpdateConvesionsList()
+                        UpdateConversionsList()
 
                         DLVURL.Text = ""
                         CurrentFileExt.Text = ""
@@ -504,9 +488,7 @@ Partial Public Class Form1
                 Dim StrDownloadFolder As String = ListViewEx1.Items(0).SubItems(2).Text
                 Dim strConversionFolder As String = ComboItem15.Text
                 Dim strCurrentFileNameNoExt As String = Path.GetFileNameWithoutExtension(strCurrentVideoFullPath)
-                Dim strCurrentFileNameNoExtAndSpaces As String = strCurrentFileNameNoExt.Replace(" ", "")
                 Dim strCurrentFileName As String = Path.GetFileName(strCurrentVideoFullPath)
-                Dim strCurrentFileNameNoSpaces As String = strCurrentFileName.Replace(" ", "")
                 Dim strCurrentFileNameNoExtAndAddCon As String = strCurrentFileNameNoExt.Replace(" ", "")
                 Dim strCurrentFileExt As String = Path.GetExtension(strCurrentVideoFullPath)
 
@@ -556,8 +538,6 @@ Partial Public Class Form1
                     End If
                     Timer1.Stop()
 
-                    Dim directory As New System.IO.DirectoryInfo(My.Settings.VideoFolder)
-
                     Dim i As Integer
                     i = ListViewEx1.Items.Count
                     ListViewEx1.Items.RemoveAt(0)
@@ -573,7 +553,7 @@ Partial Public Class Form1
 
                         ComboItem15.Text = My.Settings.ConversionFolder
 
-                        UpdateConvesionsList()
+                        UpdateConversionsList()
 
                         DLVName.Text = ListViewEx1.Items(0).Text    ' UPDATE CURRENT DOWNLOAD VIDEO INFO
                         CurrentFileExt.Text = ListViewEx1.Items(0).SubItems(1).Text
@@ -589,7 +569,7 @@ Partial Public Class Form1
 
                         ComboItem15.Text = My.Settings.ConversionFolder
 
-                        UpdateConvesionsList()
+                        UpdateConversionsList()
 
                         DLVURL.Text = ""
                         CurrentFileExt.Text = ""
@@ -614,10 +594,7 @@ Partial Public Class Form1
                 ' timer ticks and each one would open another box.
                 Timer1.Stop()
                 Dim myResult As Integer = MessageBox.Show("Your conversion failed." & vbNewLine & vbNewLine & "Please try to convert to a different format.", "Converting Error", MessageBoxButtons.OK)
-                ' The box has only an OK button, whose DialogResult value is 1.
-                If myResult = 1 Then
-
-                    Dim directory As New System.IO.DirectoryInfo(My.Settings.VideoFolder)
+                If myResult = DialogResult.OK Then
 
                     Dim i As Integer
                     i = ListViewEx1.Items.Count
@@ -643,7 +620,7 @@ Partial Public Class Form1
 
                         ComboItem15.Text = My.Settings.ConversionFolder
 
-                        UpdateConvesionsList()
+                        UpdateConversionsList()
 
                         DLVName.Text = ListViewEx1.Items(0).Text    ' UPDATE CURRENT DOWNLOAD VIDEO INFO
                         CurrentFileExt.Text = ListViewEx1.Items(0).SubItems(1).Text
@@ -659,7 +636,7 @@ Partial Public Class Form1
 
                         ComboItem15.Text = My.Settings.ConversionFolder
 
-                        UpdateConvesionsList()
+                        UpdateConversionsList()
 
                         DLVURL.Text = ""
                         CurrentFileExt.Text = ""

@@ -25,7 +25,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Sub DLVDFGGF_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Sub DLVURL_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If DLVURL.Text = Nothing Then
 
         Else
@@ -102,7 +102,6 @@ Partial Public Class Form1
     Private Sub OnDownloadComplete()
         Dim count As Integer
         Dim videoExt, videoFolder, videoName As String
-        Dim videoDir As New DirectoryInfo(My.Settings.VideoFolder)
         count = ListViewEx1.Items.Count
         videoName = ListViewEx1.Items(0).Text
         videoExt = ListViewEx1.Items(0).SubItems(1).Text
@@ -170,8 +169,8 @@ Partial Public Class Form1
                     End Try
                 End If
                 Dim proc As New Process()
-                ' appdirect3 is joined without a separator, so it must end with one.
-                proc.StartInfo.FileName = appdirect3 & "FFMPEG.EXE"
+                ' ApplicationFolder is joined without a separator, so it must end with one.
+                proc.StartInfo.FileName = ApplicationFolder & "FFMPEG.EXE"
                 proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                 ' Example output: "MyClipConverting.mov". The options ask for 320x240 at 24 fps
                 ' with 500000 b/s (500 kb/s) video, and 22050 Hz stereo audio at 64000 b/s (64
@@ -211,7 +210,7 @@ Partial Public Class Form1
                     End Try
                 End If
                 Dim proc As New Process()
-                proc.StartInfo.FileName = appdirect3 & "FFMPEG.EXE"
+                proc.StartInfo.FileName = ApplicationFolder & "FFMPEG.EXE"
                 proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                 ' Asks for 640x480 mpeg4 at 29 fps and 1500000 b/s (1.5 Mb/s) video, with 44100 Hz
                 ' stereo audio at 128 kb/s.
@@ -248,7 +247,7 @@ Partial Public Class Form1
                     End Try
                 End If
                 Dim proc As New Process()
-                proc.StartInfo.FileName = appdirect3 & "FFMPEG.EXE"
+                proc.StartInfo.FileName = ApplicationFolder & "FFMPEG.EXE"
                 proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                 ' Builds the same mp4 command as index 1.
                 proc.StartInfo.Arguments = "-i " & FileArgument(inputBase & ext) & " -vcodec mpeg4 -qscale 1 -s 640x480 -r 29 -b 1500000 -ar 44100 -ab 128000 -ac 2 " & FileArgument(outputBase & "Converting.mp4")
@@ -284,7 +283,7 @@ Partial Public Class Form1
                     End Try
                 End If
                 Dim proc As New Process()
-                proc.StartInfo.FileName = appdirect3 & "FFMPEG.EXE"
+                proc.StartInfo.FileName = ApplicationFolder & "FFMPEG.EXE"
                 proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                 ' Asks for 320x240 with 50000 b/s (50 kb/s) video, and 22050 Hz stereo audio at
                 ' 128 kb/s.
@@ -321,7 +320,7 @@ Partial Public Class Form1
                     End Try
                 End If
                 Dim proc As New Process()
-                proc.StartInfo.FileName = appdirect3 & "FFMPEG.EXE"
+                proc.StartInfo.FileName = ApplicationFolder & "FFMPEG.EXE"
                 proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                 ' Same as index 3 except the audio sample rate is 44100 Hz.
                 proc.StartInfo.Arguments = "-i " & FileArgument(inputBase & ext) & " -s 320x240 -qscale 1 -b 50000 -ar 44100 -ab 128000 -ac 2 " & FileArgument(outputBase & "Converting.flv")
@@ -337,7 +336,7 @@ Partial Public Class Form1
                 If ListViewEx1.Items.Count > 0 Then
                     UpdateDownloadsList()
                     ComboItem15.Text = My.Settings.ConversionFolder
-                    UpdateConvesionsList()
+                    UpdateConversionsList()
                     DLVName.Text = ListViewEx1.Items(0).Text
                     CurrentFileExt.Text = ListViewEx1.Items(0).SubItems(1).Text
                     DLVFolder.Text = ListViewEx1.Items(0).SubItems(2).Text
@@ -348,7 +347,7 @@ Partial Public Class Form1
                 ElseIf ListViewEx1.Items.Count = 0 Then
                     UpdateDownloadsList()
                     ComboItem15.Text = My.Settings.ConversionFolder
-                    UpdateConvesionsList()
+                    UpdateConversionsList()
                     DLVURL.Text = ""
                     CurrentFileExt.Text = ""
                     count = ListViewEx1.Items.Count
@@ -366,7 +365,7 @@ Partial Public Class Form1
                 capturer.DownloadNextVideo()
                 UpdateDownloadsList()
                 ComboItem15.Text = My.Settings.ConversionFolder
-                UpdateConvesionsList()
+                UpdateConversionsList()
                 ' Copies the new item 0 into the detail labels, using the column order noted
                 ' beside LabelItem5.
                 DLVName.Text = ListViewEx1.Items(0).Text
@@ -379,8 +378,8 @@ Partial Public Class Form1
             ElseIf count = 0 Then
                 UpdateDownloadsList()
                 ComboItem15.Text = My.Settings.ConversionFolder
-                UpdateConvesionsList()
-                ' An empty DLVURL makes DoWork and DLVDFGGF_TextChanged do nothing, so no further
+                UpdateConversionsList()
+                ' An empty DLVURL makes DoWork and DLVURL_TextChanged do nothing, so no further
                 ' download starts.
                 DLVURL.Text = ""
                 CurrentFileExt.Text = ""

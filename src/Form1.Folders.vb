@@ -59,11 +59,11 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub OnWeb01(ByVal sender As Object, ByVal e As WebBrowserNavigatingEventArgs) Handles WebBrowser2.Navigating
+    Private Sub OnNavigating(ByVal sender As Object, ByVal e As WebBrowserNavigatingEventArgs) Handles WebBrowser2.Navigating
     End Sub
 
     Private Sub TabItem2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TabItem2.MouseDown
-        UpdateConvesionsList()
+        UpdateConversionsList()
         ButtonItem7.Enabled = False
     End Sub
 

@@ -488,7 +488,6 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub OnPress(ByVal index As Integer)
 
-        Dim lvi_last As System.Windows.Forms.ListViewItem = New System.Windows.Forms.ListViewItem
         Dim lvi As System.Windows.Forms.ListViewItem = New System.Windows.Forms.ListViewItem
 
         Dim itm As CapturerBase.VideoItem = capturer.GetVideoItemByIndex(index)
@@ -572,26 +571,26 @@ Partial Public Class Form1
 
         Dim f As String
         f = System.IO.Path.GetFileName(path)
-        Dim web_path As String
-        web_path = GetDownloadedFilePath(f)
+        Dim folder_path As String
+        folder_path = GetDownloadedFilePath(f)
 
-        ComboItem17.Text = web_path
+        ComboItem17.Text = folder_path
         ' Every occurrence of "Downloads" in the path is replaced, not only the last folder name.
-        ComboItem15.Text = web_path.Replace("Downloads", "Conversions")
+        ComboItem15.Text = folder_path.Replace("Downloads", "Conversions")
 
         Return path
     End Function
     Private Sub ButtonItem22_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonItem22.Click
 
     End Sub
-    Private Sub OnWebClicK(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebBrowser2.LocationChanged
+    Private Sub OnLocationChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebBrowser2.LocationChanged
         Me.AddTextToNavLog("LocationChanged " + Me.WebBrowser2.Url.ToString())
     End Sub
-    Private Sub OnWeb01(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebBrowser2.Navigating
+    Private Sub OnNavigating(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebBrowser2.Navigating
         ' Before the first page the browser has no Url yet.
         Me.AddTextToNavLog("Navigating " + If(Me.WebBrowser2.Url Is Nothing, "", Me.WebBrowser2.Url.ToString()))
     End Sub
-    Private Sub OnWeb02(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebBrowser2.Navigated
+    Private Sub OnNavigated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebBrowser2.Navigated
         Me.AddTextToNavLog("Navigated " + Me.WebBrowser2.Url.ToString())
     End Sub
     Private Sub OnDocumentCompleted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WebBrowser2.DocumentCompleted
@@ -643,9 +642,9 @@ Partial Public Class Form1
     ''' application folder.
     ''' </summary>
     Dim MyDocuments As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\Video Download Converter\"
-    Dim ApplicationDirectory As String = Application.ExecutablePath
-    Dim AppDirect As String = ApplicationDirectory.Replace("Video Download Converter.EXE", "")
-    Dim appdirect3 As String = AppDirect.Replace("Video Download Converter.exe", "")
+    Dim ExecutablePath As String = Application.ExecutablePath
+    Dim AppDirect As String = ExecutablePath.Replace("Video Download Converter.EXE", "")
+    Dim ApplicationFolder As String = AppDirect.Replace("Video Download Converter.exe", "")
     Dim downloadmaker As New VideoDownloaderForm
     Dim WithEvents capturer As New ProxyServerCapturer()
     Dim tickCount As Int32 = 0

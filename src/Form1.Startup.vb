@@ -113,7 +113,7 @@ Partial Public Class Form1
         ComboItem17.Text = My.Settings.VideoFolder
         ComboItem15.Text = My.Settings.ConversionFolder
         UpdateDownloadsList()
-        UpdateConvesionsList()
+        UpdateConversionsList()
 
         If My.Settings.iTunesFolder = "" Then
 
@@ -146,14 +146,14 @@ Partial Public Class Form1
         ' SearchingFolders holds "|stop|"-separated roots, each ending in a backslash because
         ' subfolder names are appended directly. For example, "C:\A\|stop|D:\B\|stop|" gives two
         ' roots, and the trailing empty piece is dropped.
-        Dim secondList As New ArrayList(SearchFolder.Split(New [String]() {"|stop|"}, StringSplitOptions.RemoveEmptyEntries))
+        Dim allSearchedFolders As New ArrayList(SearchFolder.Split(New String() {"|stop|"}, StringSplitOptions.RemoveEmptyEntries))
         Dim VideoFiles As FileInfo()
         Dim VideoFile As FileInfo
         ListBox1.Items.Clear()
         ' Clearing raises no SelectedIndexChanged, so the buttons for the selection are disabled here.
         ButtonItem1.Enabled = False
         ButtonItem6.Enabled = False
-        For Each StoredFolder As String In secondList
+        For Each StoredFolder As String In allSearchedFolders
             ' Only the root is checked, so its Downloads subfolder must exist or GetFiles throws.
             If My.Computer.FileSystem.DirectoryExists(StoredFolder) = True Then
                 Dim Folder As New DirectoryInfo(StoredFolder & "Downloads")
@@ -173,17 +173,16 @@ Partial Public Class Form1
             End If
         Next
     End Sub
-    Private Sub UpdateConvesionsList()
+    Private Sub UpdateConversionsList()
         Dim SearchFolder As String = My.Settings.SearchingFolders
-        Dim secondList As New ArrayList(SearchFolder.Split(New [String]() {"|stop|"}, StringSplitOptions.RemoveEmptyEntries))
+        Dim allSearchedFolders As New ArrayList(SearchFolder.Split(New String() {"|stop|"}, StringSplitOptions.RemoveEmptyEntries))
         Dim ConversionsFiles As FileInfo()
         Dim Folder As DirectoryInfo
         Dim ConversionsFile As FileInfo
         ListBox2.Items.Clear()
         ButtonItem7.Enabled = False
-        For Each StoredFolder As String In secondList
+        For Each StoredFolder As String In allSearchedFolders
             If My.Computer.FileSystem.DirectoryExists(StoredFolder) = True Then
-                Dim Convfolder As New DirectoryInfo(StoredFolder & "Downloads")
                 ' As above, index 1 leaves the change handler's dialog branch untouched.
                 ComboBoxItem2.SelectedIndex = 1
                 Folder = New DirectoryInfo(StoredFolder & "Conversions")
@@ -209,7 +208,7 @@ Partial Public Class Form1
                 My.Settings.Save()
                 ' The box is refreshed from the saved setting so it shows exactly what was stored.
                 ComboItem15.Text = My.Settings.ConversionFolder
-                UpdateConvesionsList()
+                UpdateConversionsList()
             End If
         End If
     End Sub

@@ -38,7 +38,7 @@ Public Class MyVideosTests
             form.ListBox2.SelectedItem = name & ".mp4"
             form.ButtonItem7.RaiseClick()
             Gui.WaitFor(Function() File.ReadAllText(PlayerLog()).Contains(VDC.My.MySettings.Default.ConversionFolder & "\" & name & ".mp4 /play"))
-            GetType(Form1).GetMethod("UpdateConvesionsList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, Nothing)
+            GetType(Form1).GetMethod("UpdateConversionsList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, Nothing)
             Assert.False(form.ButtonItem7.Enabled)
         End Sub)
     End Sub
