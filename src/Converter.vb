@@ -2,13 +2,13 @@ Public Class Converter
     ''' <summary>
     ''' Full path of the running executable. The folder is derived from it on the next line.
     ''' </summary>
-    Dim ApplicationDirectory As String = Application.ExecutablePath
+    Dim ExecutablePath As String = Application.ExecutablePath
     ''' <summary>
     ''' Removing the file name leaves the folder with its trailing backslash, so "FFMPEG.EXE" can be
     ''' appended directly. Example: C:\Tools\Conv.exe gives C:\Tools\.
     ''' </summary>
-    Dim AppDirect As String = ApplicationDirectory.Replace(System.IO.Path.GetFileName(ApplicationDirectory), "")
-    Dim v2name As String
+    Dim AppDirect As String = ExecutablePath.Replace(System.IO.Path.GetFileName(ExecutablePath), "")
+    Dim videoName As String
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
@@ -32,7 +32,6 @@ Public Class Converter
         ' Text typed into the box that matches none of them is ignored here.
         If ComboBox1.Text = "Ipod Video (MPEG-4 MP4)" Then
             Dim Converted As String
-            Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
             Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
             ' Must produce the same space-free name that ButtonX2_Click gave to the encoder
             ' output. Otherwise the file polled below is never found. Example: "My Clip" becomes
@@ -45,8 +44,6 @@ Public Class Converter
             ' Converted is a String, and it is compared with 1 below. This relies on Visual
             ' Basic's implicit conversion between "0"/"1" and numbers.
             Converted = 0
-            Dim NEWDIR As String = Me.TextBox1.Text.Replace("\" & FranticName, "")
-            NEWDIR = NEWDIR.Replace("\" & fileName2 & fileExt, "")
             Try
                 ' The open throws until the output exists. StreamReader opens with read-only
                 ' sharing, so it also throws while another handle still has the file open for
@@ -100,14 +97,11 @@ Public Class Converter
             End If
         ElseIf ComboBox1.Text = "Iphone Video (MPEG-4 MP4)" Then
             Dim Converted As String
-            Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
             Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
             Dim FirstName As String = fileName2.Replace(" ", "")
             Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
             Dim BaseDir As String = Me.TextBox1.Text.Replace(fileName2 & fileExt, "")
             Converted = 0
-            Dim NEWDIR As String = Me.TextBox1.Text.Replace("\" & FranticName, "")
-            NEWDIR = NEWDIR.Replace("\" & fileName2 & fileExt, "")
             Try
                 Using sWriter As New System.IO.StreamReader(BaseDir & FirstName & "Converting.mp4")
 
@@ -140,14 +134,11 @@ Public Class Converter
             End If
         ElseIf ComboBox1.Text = "PSP Video (H.264 MP4)" Then
             Dim Converted As String
-            Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
             Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
             Dim FirstName As String = fileName2.Replace(" ", "")
             Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
             Dim BaseDir As String = Me.TextBox1.Text.Replace(fileName2 & fileExt, "")
             Converted = 0
-            Dim NEWDIR As String = Me.TextBox1.Text.Replace("\" & FranticName, "")
-            NEWDIR = NEWDIR.Replace("\" & fileName2 & fileExt, "")
             Try
                 Using sWriter As New System.IO.StreamReader(BaseDir & FirstName & "Converting.mp4")
 
@@ -180,14 +171,11 @@ Public Class Converter
             End If
         ElseIf ComboBox1.Text = "Windows Media Video (V.7 WMV)" Then
             Dim Converted As String
-            Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
             Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
             Dim FirstName As String = fileName2.Replace(" ", "")
             Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
             Dim BaseDir As String = Me.TextBox1.Text.Replace(fileName2 & fileExt, "")
             Converted = 0
-            Dim NEWDIR As String = Me.TextBox1.Text.Replace("\" & FranticName, "")
-            NEWDIR = NEWDIR.Replace("\" & fileName2 & fileExt, "")
             Try
                 ' The extension must match the output name given to the encoder in the WMV branch
                 ' of ButtonX2_Click.
@@ -224,14 +212,11 @@ Public Class Converter
             End If
         ElseIf ComboBox1.Text = "Cell Phone (H.263 3GP)" Then
             Dim Converted As String
-            Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
             Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
             Dim FirstName As String = fileName2.Replace(" ", "")
             Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
             Dim BaseDir As String = Me.TextBox1.Text.Replace(fileName2 & fileExt, "")
             Converted = 0
-            Dim NEWDIR As String = Me.TextBox1.Text.Replace("\" & FranticName, "")
-            NEWDIR = NEWDIR.Replace("\" & fileName2 & fileExt, "")
             Try
                 Using sWriter As New System.IO.StreamReader(BaseDir & FirstName & "Converting.3gp")
 
@@ -265,14 +250,11 @@ Public Class Converter
             End If
         ElseIf ComboBox1.Text = "XVid MPEG-4 Codec (AVI)" Then
             Dim Converted As String
-            Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
             Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
             Dim FirstName As String = fileName2.Replace(" ", "")
             Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
             Dim BaseDir As String = Me.TextBox1.Text.Replace(fileName2 & fileExt, "")
             Converted = 0
-            Dim NEWDIR As String = Me.TextBox1.Text.Replace("\" & FranticName, "")
-            NEWDIR = NEWDIR.Replace("\" & fileName2 & fileExt, "")
             Try
                 Using sWriter As New System.IO.StreamReader(BaseDir & FirstName & "Converting.avi")
 
@@ -306,14 +288,11 @@ Public Class Converter
             End If
         ElseIf ComboBox1.Text = "MPEG Audio Layer 3 (MP3)" Then
             Dim Converted As String
-            Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
             Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
             Dim FirstName As String = fileName2.Replace(" ", "")
             Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
             Dim BaseDir As String = Me.TextBox1.Text.Replace(fileName2 & fileExt, "")
             Converted = 0
-            Dim NEWDIR As String = Me.TextBox1.Text.Replace("\" & FranticName, "")
-            NEWDIR = NEWDIR.Replace("\" & fileName2 & fileExt, "")
             Try
                 Using sWriter As New System.IO.StreamReader(BaseDir & FirstName & "Converting.mp3")
 
@@ -398,18 +377,18 @@ Public Class Converter
                 ' text.
                 If ComboBox1.Text = "Ipod Video (MPEG-4 MP4)" Then
                     Dim FFMPEG As String
-                    v2name = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
+                    videoName = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim FirstName As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim SecondName As String = FirstName.Replace(" ", "")
-                    Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
-                    Dim FrunticName As String = FranticName.Replace(" ", "")
+                    Dim fullFileName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
+                    Dim newName As String = fullFileName.Replace(" ", "")
                     Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim ThirdName As String = fileName2.Replace(" ", "")
                     Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
-                    Dim horse As String = Me.TextBox1.Text
+                    Dim sourcePath As String = Me.TextBox1.Text
                     ' Source folder with its trailing backslash. Example: C:\Videos\My Clip.avi
                     ' gives C:\Videos\.
-                    Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
+                    Dim BaseDir As String = sourcePath.Replace(FirstName & fileExt, "")
                     ' The first tick comes 5000 ms later. By then the rename and process start
                     ' below have already run on this thread.
                     Timer1.Start()
@@ -424,7 +403,7 @@ Public Class Converter
                     ' split them into separate arguments. The source is renamed to its space-free
                     ' name first. Timer1_Tick renames it back.
                     If FirstName.Contains(" ") Then
-                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
+                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, newName)
                     End If
                     ' The arguments use file names relative to this folder. Both the input and the
                     ' output therefore resolve to the source folder.
@@ -448,16 +427,16 @@ Public Class Converter
                     End Try
                 ElseIf ComboBox1.Text = "Iphone Video (MPEG-4 MP4)" Then
                     Dim FFMPEG As String
-                    v2name = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
+                    videoName = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim FirstName As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim SecondName As String = FirstName.Replace(" ", "")
-                    Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
-                    Dim FrunticName As String = FranticName.Replace(" ", "")
+                    Dim fullFileName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
+                    Dim newName As String = fullFileName.Replace(" ", "")
                     Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim ThirdName As String = fileName2.Replace(" ", "")
                     Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
-                    Dim horse As String = Me.TextBox1.Text
-                    Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
+                    Dim sourcePath As String = Me.TextBox1.Text
+                    Dim BaseDir As String = sourcePath.Replace(FirstName & fileExt, "")
                     Timer1.Start()
                     LoadingFiles.Show()
                     LoadingFiles.BringToFront()
@@ -465,7 +444,7 @@ Public Class Converter
                     Me.Hide()
                     LoadingFiles.BringToFront()
                     If FirstName.Contains(" ") Then
-                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
+                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, newName)
 
                     End If
                     'CHANGE DIR TO DEFAULT EXPORT
@@ -483,23 +462,23 @@ Public Class Converter
                     End Try
                 ElseIf ComboBox1.Text = "PSP Video (H.264 MP4)" Then
                     Dim FFMPEG As String
-                    v2name = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
+                    videoName = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim FirstName As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim SecondName As String = FirstName.Replace(" ", "")
-                    Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
-                    Dim FrunticName As String = FranticName.Replace(" ", "")
+                    Dim fullFileName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
+                    Dim newName As String = fullFileName.Replace(" ", "")
                     Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim ThirdName As String = fileName2.Replace(" ", "")
                     Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
-                    Dim horse As String = Me.TextBox1.Text
-                    Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
+                    Dim sourcePath As String = Me.TextBox1.Text
+                    Dim BaseDir As String = sourcePath.Replace(FirstName & fileExt, "")
                     Timer1.Start()
                     LoadingFiles.Show()
                     LoadingFiles.BringToFront()
                     Me.Hide()
                     LoadingFiles.BringToFront()
                     If FirstName.Contains(" ") Then
-                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
+                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, newName)
                     End If
                     'CHANGE DIR TO DEFAULT EXPORT
                     My.Computer.FileSystem.CurrentDirectory = BaseDir
@@ -517,23 +496,23 @@ Public Class Converter
                     End Try
                 ElseIf ComboBox1.Text = "Windows Media Video (V.7 WMV)" Then
                     Dim FFMPEG As String
-                    v2name = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
+                    videoName = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim FirstName As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim SecondName As String = FirstName.Replace(" ", "")
-                    Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
-                    Dim FrunticName As String = FranticName.Replace(" ", "")
+                    Dim fullFileName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
+                    Dim newName As String = fullFileName.Replace(" ", "")
                     Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim ThirdName As String = fileName2.Replace(" ", "")
                     Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
-                    Dim horse As String = Me.TextBox1.Text
-                    Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
+                    Dim sourcePath As String = Me.TextBox1.Text
+                    Dim BaseDir As String = sourcePath.Replace(FirstName & fileExt, "")
                     Timer1.Start()
                     LoadingFiles.Show()
                     LoadingFiles.BringToFront()
                     Me.Hide()
                     LoadingFiles.BringToFront()
                     If FirstName.Contains(" ") Then
-                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
+                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, newName)
                     End If
                     'CHANGE DIR TO DEFAULT EXPORT
                     My.Computer.FileSystem.CurrentDirectory = BaseDir
@@ -552,16 +531,16 @@ Public Class Converter
                     End Try
                 ElseIf ComboBox1.Text = "Cell Phone (H.263 3GP)" Then
                     Dim FFMPEG As String
-                    v2name = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
+                    videoName = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim FirstName As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim SecondName As String = FirstName.Replace(" ", "")
-                    Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
-                    Dim FrunticName As String = FranticName.Replace(" ", "")
+                    Dim fullFileName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
+                    Dim newName As String = fullFileName.Replace(" ", "")
                     Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim ThirdName As String = fileName2.Replace(" ", "")
                     Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
-                    Dim horse As String = Me.TextBox1.Text
-                    Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
+                    Dim sourcePath As String = Me.TextBox1.Text
+                    Dim BaseDir As String = sourcePath.Replace(FirstName & fileExt, "")
                     Timer1.Start()
                     LoadingFiles.Show()
                     LoadingFiles.BringToFront()
@@ -569,7 +548,7 @@ Public Class Converter
                     Me.Hide()
                     LoadingFiles.BringToFront()
                     If FirstName.Contains(" ") Then
-                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
+                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, newName)
                     End If
                     'CHANGE DIR TO DEFAULT EXPORT
                     My.Computer.FileSystem.CurrentDirectory = BaseDir
@@ -587,23 +566,23 @@ Public Class Converter
                     End Try
                 ElseIf ComboBox1.Text = "XVid MPEG-4 Codec (AVI)" Then
                     Dim FFMPEG As String
-                    v2name = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
+                    videoName = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim FirstName As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim SecondName As String = FirstName.Replace(" ", "")
-                    Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
-                    Dim FrunticName As String = FranticName.Replace(" ", "")
+                    Dim fullFileName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
+                    Dim newName As String = fullFileName.Replace(" ", "")
                     Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim ThirdName As String = fileName2.Replace(" ", "")
                     Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
-                    Dim horse As String = Me.TextBox1.Text
-                    Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
+                    Dim sourcePath As String = Me.TextBox1.Text
+                    Dim BaseDir As String = sourcePath.Replace(FirstName & fileExt, "")
                     Timer1.Start()
                     LoadingFiles.Show()
                     LoadingFiles.BringToFront()
                     Me.Hide()
                     LoadingFiles.BringToFront()
                     If FirstName.Contains(" ") Then
-                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
+                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, newName)
                     End If
                     'CHANGE DIR TO DEFAULT EXPORT
                     My.Computer.FileSystem.CurrentDirectory = BaseDir
@@ -622,23 +601,23 @@ Public Class Converter
                     End Try
                 ElseIf ComboBox1.Text = "MPEG Audio Layer 3 (MP3)" Then
                     Dim FFMPEG As String
-                    v2name = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
+                    videoName = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim FirstName As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim SecondName As String = FirstName.Replace(" ", "")
-                    Dim FranticName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
-                    Dim FrunticName As String = FranticName.Replace(" ", "")
+                    Dim fullFileName As String = System.IO.Path.GetFileName(Me.TextBox1.Text)
+                    Dim newName As String = fullFileName.Replace(" ", "")
                     Dim fileName2 As String = System.IO.Path.GetFileNameWithoutExtension(Me.TextBox1.Text)
                     Dim ThirdName As String = fileName2.Replace(" ", "")
                     Dim fileExt As String = System.IO.Path.GetExtension(Me.TextBox1.Text)
-                    Dim horse As String = Me.TextBox1.Text
-                    Dim BaseDir As String = horse.Replace(FirstName & fileExt, "")
+                    Dim sourcePath As String = Me.TextBox1.Text
+                    Dim BaseDir As String = sourcePath.Replace(FirstName & fileExt, "")
                     Timer1.Start()
                     LoadingFiles.Show()
                     LoadingFiles.BringToFront()
                     Me.Hide()
                     LoadingFiles.BringToFront()
                     If FirstName.Contains(" ") Then
-                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, FrunticName)
+                        My.Computer.FileSystem.RenameFile(Me.TextBox1.Text, newName)
                     End If
                     'CHANGE DIR TO DEFAULT EXPORT
                     My.Computer.FileSystem.CurrentDirectory = BaseDir
