@@ -12,7 +12,7 @@ Public Class ConverterForm
     ''' </summary>
     Dim tickCount As Integer = 0
     ''' <summary>
-    ''' Both folders start from settings but are overwritten by GetCurrentVideoFullPath on every
+    ''' Both folders start from settings but are overwritten by GetCurrentVideoFileName on every
     ''' click and every tick.
     ''' </summary>
     Dim conversionFolder As String = My.Settings.ConversionFolder
@@ -75,7 +75,7 @@ Public Class ConverterForm
     ''' Returns only the file name with its extension, not a full path, and as a side effect sets
     ''' videoFolder and conversionFolder for the selected file.
     ''' </summary>
-    Private Function GetCurrentVideoFullPath() As String
+    Private Function GetCurrentVideoFileName() As String
         ' Move file to conversion folder
         Dim thePath As String = Form1.GetDownloadedFilePath(ComboBox1.Text)
 
@@ -128,7 +128,7 @@ Public Class ConverterForm
         ' executable.
         Dim exePath As String = fullPath.Replace("Video Download Converter.exe", "")
 
-        Dim fileNameWithExtension As String = GetCurrentVideoFullPath()
+        Dim fileNameWithExtension As String = GetCurrentVideoFileName()
 
         Dim FileNameOnly As String = Path.GetFileNameWithoutExtension(fileNameWithExtension)
         Dim fullFileName As String = Path.GetFileName(fileNameWithExtension)
@@ -303,7 +303,7 @@ Public Class ConverterForm
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
-        Dim fail As Boolean = False
+        Dim FFmpegProcessFound As Boolean = False
         tickCount += 1
 
         'Set resultvalue to 1 if file converted correctly, and -1 if failed.
@@ -313,7 +313,7 @@ Public Class ConverterForm
         For Each p As Process In Process.GetProcessesByName("ffmpeg")
             ' Set when any process named "ffmpeg" exists, including ones this form did not start,
             ' which holds off the failure result.
-            fail = True
+            FFmpegProcessFound = True
             If p.Responding = False Then
                 ' Any ffmpeg process that reports not responding is killed, whoever started it.
                 p.Kill()
@@ -326,7 +326,7 @@ Public Class ConverterForm
         Dim exePath As String = fullPath.Replace("Video Download Converter.exe", "")
 
         'Get file names and folder information
-        Dim fileNameWithExtension As String = GetCurrentVideoFullPath()
+        Dim fileNameWithExtension As String = GetCurrentVideoFileName()
         Dim FileNameOnly As String = Path.GetFileNameWithoutExtension(fileNameWithExtension)
         Dim fullFileName As String = Path.GetFileName(fileNameWithExtension)
         Dim oldName As String = FileNameOnly.Replace(" ", "")
@@ -370,7 +370,7 @@ Public Class ConverterForm
             Catch ex As Exception
 
                 ' Failure needs both no running ffmpeg process and a fifth tick.
-                If fail = False And tickCount >= 5 Then
+                If FFmpegProcessFound = False And tickCount >= 5 Then
                     'Indicates failure.
                     resultValue = -1
                 End If
@@ -439,7 +439,7 @@ Public Class ConverterForm
 
             Catch ex As Exception
 
-                If fail = False And tickCount >= 5 Then
+                If FFmpegProcessFound = False And tickCount >= 5 Then
                     'Indicates failure.
                     resultValue = -1
                 End If
@@ -498,7 +498,7 @@ Public Class ConverterForm
 
             Catch ex As Exception
 
-                If fail = False And tickCount >= 5 Then
+                If FFmpegProcessFound = False And tickCount >= 5 Then
                     'Indicates failure.
                     resultValue = -1
                 End If
@@ -560,7 +560,7 @@ Public Class ConverterForm
 
             Catch ex As Exception
 
-                If fail = False And tickCount >= 5 Then
+                If FFmpegProcessFound = False And tickCount >= 5 Then
                     'Indicates failure.
                     resultValue = -1
                 End If
@@ -622,7 +622,7 @@ Public Class ConverterForm
 
             Catch ex As Exception
 
-                If fail = False And tickCount >= 5 Then
+                If FFmpegProcessFound = False And tickCount >= 5 Then
                     'Indicates failure.
                     resultValue = -1
                 End If
